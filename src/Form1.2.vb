@@ -12,7 +12,6 @@ Partial Public Class Form1
 
     Const VendorID As Integer = 1240
     Const ProductID As Integer = 32
-    Dim gSMB As Boolean
 
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 

@@ -5,9 +5,6 @@ Imports System.IO
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Const VendorID As Integer = &H4D8 'HID veri
-    Const ProductID As Integer = &H20
-
     Private Sub ButtonDilTR_Click(sender As Object, e As EventArgs)
         On Error Resume Next
         If Not gLang Then
@@ -208,10 +205,6 @@ Partial Public Class Form1
         MsgBox(IIf(gLang, "Açılan sayfada ""Ayıkla"" butonuna basınız.", "Please click the ""Extract"" button on the page that opens."), MsgBoxStyle.Information)
         Return True
     End Function
-
-    Private Declare Function SetForegroundWindow Lib "user32" (ByVal hWnd As IntPtr) As Boolean
-
-    Private Declare Function ShowWindow Lib "user32" (ByVal hWnd As IntPtr, ByVal nCmdShow As Integer) As Boolean
 
     ''' <summary>Kayit yapilan dosyanin yolunu degisen dosyalar listesine ekle (Kendi Menum modelleri).</summary>
     Private Sub MarkFileChanged(ByVal tamYol As String)

@@ -4,12 +4,9 @@ Imports System.Runtime.CompilerServices
 Imports System.IO
 Imports System.Media
 Imports System.Net
-
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Const VendorID As Integer = &H4D8    's VID - HID device's VID
-    Const ProductID As Integer = &H20    's PID - HID device's PID
 
     ' SOKET LİSTESİ – programlı maddeler ayrı renkte gösterilir
     Private Sub ShowSelectionPanel(ByVal targetBtn As Button, ByVal items As String())

@@ -1,0 +1,12 @@
+Public Class StartTests
+    <Fact>
+    Public Sub J1_StartShowsAmberMenuAndNoDevice()
+        Ui.Run(Sub()
+                   Dim f = WindowsApplication5.My.MyProject.Forms.Form1
+                   f.Show()
+                   Ui.Pump(300)
+                   Assert.True(f.Button1.Visible)
+                   Assert.Equal("Cihaz yok!", f.Label2.Text)
+               End Sub)
+    End Sub
+End Class
