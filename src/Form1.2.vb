@@ -575,6 +575,24 @@ Partial Public Class Form1
         End If
     End Sub
 
+    ' Takilan cihazi baslat: acilistaki gibi $E0, $E1 (aktif) ve $L0
+    Private Sub BeginProg()
+        BufferOut(0) = 0
+        BufferOut(1) = 36
+        BufferOut(2) = &H45
+        BufferOut(3) = &H30 'kapali acilis suresi
+        For i As Integer = 4 To 13
+            BufferOut(i) = 0
+        Next i
+        Call hidWriteEx(VendorID, ProductID, BufferOut(0))
+        BufferOut(3) = &H31 'aktif
+        Call hidWriteEx(VendorID, ProductID, BufferOut(0))
+
+        BufferOut(2) = &H4C
+        BufferOut(3) = &H30
+        Call hidWriteEx(VendorID, ProductID, BufferOut(0))
+    End Sub
+
     Public Sub OnUnplugged(ByVal pHandle As Integer)
         If hidGetVendorID(pHandle) = VendorID And hidGetProductID(pHandle) = ProductID Then
             Call hidSetReadNotify(hidGetHandle(VendorID, ProductID), False)
