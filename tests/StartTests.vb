@@ -7,6 +7,8 @@ Public Class StartTests
                    Ui.Pump(300)
                    Assert.True(f.Button1.Visible)
                    Assert.Equal("Cihaz yok!", f.Label2.Text)
+                   ' the no-device text stands above the big reading that shares its place
+                   Assert.True(f.Label2.Visible AndAlso f.Controls.GetChildIndex(f.Label2) < f.Controls.GetChildIndex(f.Label8))
                End Sub)
     End Sub
 End Class
