@@ -29,6 +29,13 @@ Public Class KartTile
         Me.SetStyle(ControlStyles.UserPaint Or ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw, True)
     End Sub
 
+    Protected Overrides Sub OnClick(e As EventArgs)
+        ' A Control raises Click for every mouse button; the right button belongs to the
+        ' ContextMenuStrip, so only the left one opens the card or the empty slot.
+        If TypeOf e Is MouseEventArgs AndAlso DirectCast(e, MouseEventArgs).Button <> MouseButtons.Left Then Return
+        MyBase.OnClick(e)
+    End Sub
+
     Protected Overrides Sub OnPaint(e As PaintEventArgs)
         Dim g = e.Graphics
         g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
