@@ -605,6 +605,7 @@ Partial Public Class FormKartDetay
         For i As Integer = 1 To ZOOM_ADIM_SAYISI
             TekerlekAdimiUygulaOdakli()
         Next
+        OverlayGuncelle()
     End Sub
 
     Private Sub TekerlekAdimiUygulaOdakli()
