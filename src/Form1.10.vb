@@ -2,6 +2,8 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     Partial Friend Class MeasuredCorrectFinish
+        Public MainForm As Form1
+
         Partial Friend Class ReportOnceState
             Public ReportTimer As Timer
             Public Scope As MeasuredCorrectFinish
@@ -16,6 +18,34 @@ Partial Public Class Form1
                 Scope.MainForm.GosteRapor()
             End Sub
         End Class
+    End Class
+
+    ''' <summary>
+    ''' Ondalikli okuma (Timer1_Tick): tam kisim caldiktan sonra ilk zamanlayici nokta sesini, ikinci
+    ''' zamanlayici ondalik kismin dort haneli WAV'ini calar. Her zamanlayici bir kez tetiklenir.
+    ''' </summary>
+    Friend Class PinSoundSequence
+        Public Owner As Form1
+        Public DecimalValue As Long
+        Public PointSound As String
+        Public FirstTimer As Timer
+        Public SecondTimer As Timer
+
+        Public Sub New(ByVal owner As Form1)
+            Me.Owner = owner
+        End Sub
+
+        Public Sub FirstTimer_Tick(ts As Object, te As EventArgs)
+            FirstTimer.Stop()
+            FirstTimer.Dispose()
+            If Owner.gSound Then Owner.SafePlay(Application.StartupPath & "\mp3\" & PointSound & ".wav")
+        End Sub
+
+        Public Sub SecondTimer_Tick(ts As Object, te As EventArgs)
+            SecondTimer.Stop()
+            SecondTimer.Dispose()
+            If Owner.gSound Then Owner.SafePlay(Application.StartupPath & "\mp3\" & Format(DecimalValue, "0000") & ".wav")
+        End Sub
     End Class
 
     ''' <summary>

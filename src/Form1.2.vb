@@ -316,6 +316,31 @@ Partial Public Class Form1
         End Sub)
     End Sub
 
+    ' Ayarlar GÜNCELLE: surum dosyasini oku; ayni surumse bildir, degilse indirme onayi sor
+    Public Function CheckUpdateAndConfirm() As Boolean
+        Try
+            Dim req = CType(WebRequest.Create("https://updates.example/VOBOX2/version.txt"), HttpWebRequest)
+            req.Method = "GET" : req.Timeout = 8000
+            req.CachePolicy = New System.Net.Cache.RequestCachePolicy(System.Net.Cache.RequestCacheLevel.BypassCache)
+            Dim remoteVer As String
+            Using resp As WebResponse = req.GetResponse()
+                remoteVer = New System.IO.StreamReader(resp.GetResponseStream(), System.Text.Encoding.UTF8).ReadToEnd().Trim()
+            End Using
+            If remoteVer = APP_VERSION Then
+                MsgBox(IIf(gLang, "VOBOX güncel (" & APP_VERSION & ").", "VOBOX is up to date (" & APP_VERSION & ")."), MsgBoxStyle.Information)
+                Return False
+            End If
+            If gLang Then
+                Return MsgBox("Yeni VOBOX sürümü (" & remoteVer & ") mevcut. İndirilsin mi?", MsgBoxStyle.YesNo, "Sürüm Güncelleme") = MsgBoxResult.Yes
+            Else
+                Return MsgBox("New VOBOX version (" & remoteVer & ") available. Download?", MsgBoxStyle.YesNo, "Software Update") = MsgBoxResult.Yes
+            End If
+        Catch ex As Exception
+            MsgBox(IIf(gLang, "İndirme hatası: " & ex.Message, "Download error: " & ex.Message), MsgBoxStyle.Critical)
+            Return False
+        End Try
+    End Function
+
     ' ── Lisans cache ──────────────────────────────────────────────────────────────
     Private Function LicenseCachePath() As String
         Return IO.Path.Combine(Application.StartupPath, "lisans.dat")

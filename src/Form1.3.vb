@@ -499,4 +499,24 @@ Partial Public Class Form1
         End If
     End Sub
 
+    ''' <summary>
+    ''' Cihazin kayit anahtarina gore mod butonunu Amber aktif renge boyar, digerlerini pasif yapar.
+    ''' "2" diyot, "1" volt, "3" CIC, "5" kucuk ekran; "8" (SHK) butonsuz; baska anahtar dokunmaz.
+    ''' </summary>
+    Private Sub SelectColorButton(ByVal key As String)
+        Dim aktifBtn As Button
+        Select Case key
+            Case "2" : aktifBtn = Button1
+            Case "1" : aktifBtn = Button3
+            Case "3" : aktifBtn = Button11
+            Case "5" : aktifBtn = Button2
+            Case "8" : aktifBtn = Nothing
+            Case Else : Exit Sub
+        End Select
+        For Each btn As Button In {Button1, Button3, Button11, Button2}
+            btn.BackColor = If(btn Is aktifBtn, Tema.AmberAktifZemin, Tema.AmberPasifZemin)
+            btn.ForeColor = If(btn Is aktifBtn, Tema.AmberAktifYazi, Tema.AmberPasifYazi)
+        Next
+    End Sub
+
 End Class

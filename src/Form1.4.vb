@@ -7,7 +7,7 @@ Partial Public Class Form1
 #End Region
 
     ' Timer tick event - Label2 görünürlüğü kontrolü
-    Private Sub Timer1_Tick(sender As Object, e As EventArgs)
+    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         ' Label2 görünürlüğünü kontrol et (500ms gecikme sonrası gizle)
         If gLabel2Timer >= 0 Then
             ' Label2 is hidden 500 ms after its start time. A gLabel2Timer value of -1 means no
@@ -308,6 +308,11 @@ Partial Public Class Form1
 
     End Sub
 
+    ' Esitlik hatasi bekleme suresi doldu: OnRead'deki DoEvents dongusu biter
+    Private Sub Timer2_Tick(sender As Object, e As EventArgs) Handles Timer2.Tick
+        Timer2Stat = True
+    End Sub
+
     ''' <summary>
     ''' Pin numbers use the same file scheme as diode values. Pin 7 plays 0007 in Turkish or 2007 in
     ''' English. Nothing plays when sound is off.
@@ -448,7 +453,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs)
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         If Not HidConnected Then Exit Sub
         On Error Resume Next
         If Button13.Visible Then
@@ -627,8 +632,9 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs)
-
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+        ' KÜÇÜK EKRAN: gizli Button9 ile ayni is ($MK ve baslik degisimi)
+        Button9_Click(sender, e)
     End Sub
 
 End Class

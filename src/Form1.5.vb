@@ -1,7 +1,7 @@
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs)
+    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
 
 
         ' CİHAZ BAĞLI DEĞİLSE HİÇBİR ŞEY YAPMA
@@ -105,7 +105,7 @@ Partial Public Class Form1
         ghold = False
     End Sub
 
-    Private Sub Button4_Click(sender As Object, e As EventArgs)
+    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
 
 
         ' ✅ LİSANS KONTROLÜ - Kilitlendiyse yetkisizlendir ve çık
@@ -137,6 +137,11 @@ Partial Public Class Form1
         End Try
 
 
+    End Sub
+
+    ' FormIndex kapaninca ana pencereyi tekrar goster
+    Private Sub bn(sender As Object, e As FormClosedEventArgs)
+        Me.Show()
     End Sub
 
     Private Sub Button5_Click(sender As Object, e As EventArgs)
@@ -184,7 +189,7 @@ Partial Public Class Form1
         SafePlay(Application.StartupPath & "\mp3\click.wav")
     End Sub
 
-    Private Sub Button11_Click(sender As Object, e As EventArgs)
+    Private Sub Button11_Click(sender As Object, e As EventArgs) Handles Button11.Click
 
 
         ' CİHAZ BAĞLI DEĞİLSE HİÇBİR ŞEY YAPMA
@@ -277,12 +282,12 @@ Partial Public Class Form1
         ghold = False
     End Sub
 
-    Private Sub Button12_Click(sender As Object, e As EventArgs)
-
-
+    Private Sub Button12_Click(sender As Object, e As EventArgs) Handles Button12.Click
+        ' AYARLAR: gizli Button10 ile ayni is (ayar penceresi Form3)
+        Button10_Click(sender, e)
     End Sub
 
-    Private Sub Button9_Click(sender As Object, e As EventArgs)
+    Private Sub Button9_Click(sender As Object, e As EventArgs) Handles Button9.Click
 
         ' CİHAZ BAĞLI DEĞİLSE HİÇBİR ŞEY YAPMA
         If Not HidConnected Then Exit Sub
@@ -341,7 +346,7 @@ Partial Public Class Form1
         SafePlay(Application.StartupPath & "\mp3\click.wav")
     End Sub
 
-    Private Sub Button10_Click(sender As Object, e As EventArgs)
+    Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button10.Click
 
         ' CİHAZ BAĞLI DEĞİLSE HİÇBİR ŞEY YAPMA
         If Not HidConnected Then
@@ -687,6 +692,11 @@ Partial Public Class Form1
         PanelDil.Visible = True
         PanelDil.BringToFront()
 
+    End Sub
+
+    ' ===== AYAR - GUNCELLE: surum kontrolu =====
+    Private Sub ButtonAyarB5_Click(sender As Object, e As EventArgs)
+        CheckForUpdateSilently()
     End Sub
 
     ' Soket menusu acik mi

@@ -376,6 +376,11 @@ Partial Public Class Form1
         End Using
     End Sub
 
+    ''' <summary>Metin dosyasini (Kendi Menum) ayni multipart yuklemeyle gonder.</summary>
+    Private Sub HttpUploadFile(uploadUrl As String, seriNo As String, goreliYol As String, icerik As String)
+        HttpUploadDosyaBinary(uploadUrl, seriNo, goreliYol, System.Text.Encoding.UTF8.GetBytes(icerik), Path.GetFileName(goreliYol))
+    End Sub
+
     ''' <summary>Atlas yukleme veya silme sirasinda meydana gelen hatalari uygulama klasorundeki Atlas\yukleme_hatalari.log dosyasina yaz.</summary>
     Private Sub AtlasYuklemeHatasiKaydet(mesaj As String)
         Try
@@ -436,6 +441,39 @@ Partial Public Class Form1
             Catch
             End Try
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Seri noya ait yedegi yuklemelerin gittigi sunucudan indirir: once dosya listesi (goreliYol
+    ''' satirlari), sonra her dosya. Atlas/ ile baslayanlar Atlas klasorune, digerleri
+    ''' KENDI_MENUM\MODELLER altina yazilir.
+    ''' </summary>
+    Public Sub RestoreBackupFromServer()
+        Try
+            Dim wc As New System.Net.WebClient()
+            wc.Proxy = Nothing
+            Dim alanlar As New System.Collections.Specialized.NameValueCollection()
+            alanlar("anahtar") = "YOUR_API_KEY"
+            alanlar("seriNo") = gReceivedSN.Trim()
+            Dim liste As String = System.Text.Encoding.UTF8.GetString(wc.UploadValues("https://server.example/VOBOX2/restore.php", alanlar))
+            Dim sayi As Integer = 0
+            For Each goreliYol As String In liste.Split(New String() {vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+                alanlar("goreliYol") = goreliYol.Trim()
+                Dim veri() As Byte = wc.UploadValues("https://server.example/VOBOX2/restore.php", alanlar)
+                Dim hedef As String
+                If goreliYol.StartsWith("Atlas/") Then
+                    hedef = Application.StartupPath & "\" & goreliYol.Trim().Replace("/Pinler.txt", "/pinler.txt").Replace("/KartFoto.jpg", "/foto.jpg").Replace("/", "\")
+                Else
+                    hedef = Application.StartupPath & "\KENDI_MENUM\MODELLER\" & goreliYol.Trim().Replace("/", "\")
+                End If
+                Directory.CreateDirectory(Path.GetDirectoryName(hedef))
+                File.WriteAllBytes(hedef, veri)
+                sayi += 1
+            Next
+            MsgBox(IIf(gLang, "Yedek geri yüklendi: " & sayi & " dosya.", "Backup restored: " & sayi & " files."), MsgBoxStyle.Information)
+        Catch ex As Exception
+            MsgBox(IIf(gLang, "İndirme hatası: " & ex.Message, "Download error: " & ex.Message), MsgBoxStyle.Critical)
+        End Try
     End Sub
 
 

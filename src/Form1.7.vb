@@ -71,7 +71,7 @@ Partial Public Class Form1
 
         Me.Invalidate()
     End Sub
-    Private Sub IphoneModelBtn_Click(sender As Object, e As EventArgs)
+    Private Sub IphoneModelBtn_Click(sender As Object, e As EventArgs) Handles Button13.Click, Button14.Click, Button15.Click, Button16.Click, Button17.Click, Button18.Click, Button19.Click, Button20.Click, Button21.Click, Button22.Click, Button23.Click, Button24.Click, Button25.Click, Button26.Click, Button27.Click, Button28.Click, Button29.Click, Button30.Click, Button31.Click, Button32.Click, Button33.Click, Button34.Click, Button35.Click, Button36.Click, Button37.Click, Button38.Click, Button39.Click, Button40.Click, Button41.Click, Button42.Click, Button43.Click, Button44.Click
         Dim clickedBtn = DirectCast(sender, Button)
 
         If clickedBtn.Text = "" Then

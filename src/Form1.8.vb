@@ -516,4 +516,18 @@ Partial Public Class Form1
         End Try
     End Sub
 
+    ''' <summary>
+    ''' WAV dosyasini beklemeden calar. Dosya yoksa ya da makinede ses yoksa sessizce gecer (Mono'da
+    ''' eksik dosya arka planda hata atar, bu yuzden once varligina bakilir).
+    ''' </summary>
+    Friend Sub SafePlay(ByVal path As String)
+        Try
+            If File.Exists(path) Then
+                Dim sp As New SoundPlayer(path)
+                sp.Play()
+            End If
+        Catch
+        End Try
+    End Sub
+
 End Class
