@@ -228,9 +228,9 @@ Partial Public Class Form1
         Label3.BackColor = Tema.AmberEkranZemin
         Label7.BackColor = Tema.AmberEkranZemin
         Label1.BringToFront()
-        Label2.BringToFront()
         Label6.BringToFront()
         Label8.BringToFront()
+        Label2.BringToFront()
 
         ' ── Butonlara ikon ekle ─────────────────────────────────────────────────
         Tema.AmberButonKur(Button1, 12, Tema.IkonDiyot(Tema.AmberPasifYazi, 20))
