@@ -287,8 +287,6 @@ Partial Public Class Form1
         Label3.Visible = True
         Label6.Visible = True
         Label8.Visible = True
-        ' Cihaz yoksa uyari, LCD duzeninde one alinan Label8'in ustunde kalir
-        If Not HidConnected Then Label2.BringToFront()
 
     End Sub
 
