@@ -357,6 +357,9 @@ Partial Public Class Form1
                     If args.Error IsNot Nothing OrElse args.Cancelled OrElse args.Result Is Nothing Then
                         Return
                     End If
+                    ' İndirilen resmi kutuya koy (görüntüleyici bu arada kapandıysa atla)
+                    If imgViewerPb Is Nothing Then Return
+                    imgViewerPb.Image = Image.FromStream(New MemoryStream(args.Result))
                 End Sub)
             ' A pin text that is not an absolute URI throws here. The catch then shows the error,
             ' and the sound and button updates below are skipped for this pin.

@@ -16,6 +16,31 @@ Partial Public Class Form1
         End If
     End Sub
 
+    ' ◄ : bir önceki pin
+    Private Sub ImgPrev_Click(sender As Object, e As EventArgs)
+        If imgAutoTimer IsNot Nothing Then imgAutoTimer.Stop() : imgAutoTimer.Dispose() : imgAutoTimer = Nothing
+        If imgViewerIndex > 0 Then imgViewerIndex -= 1 : ImgLoad()
+    End Sub
+
+    ' ► : bir sonraki pin, son pinde görüntüleyici kapanır
+    Private Sub ImgNext_Click(sender As Object, e As EventArgs)
+        If imgAutoTimer IsNot Nothing Then imgAutoTimer.Stop() : imgAutoTimer.Dispose() : imgAutoTimer = Nothing
+        If imgViewerIndex < pinList.Count - 1 Then
+            imgViewerIndex += 1 : ImgLoad()
+        Else
+            CloseImgViewer()
+        End If
+    End Sub
+
+    ' BAŞA DÖN: ilk pine dön, test baştan
+    Private Sub ImgBasaDon_Click(sender As Object, e As EventArgs)
+        If imgAutoTimer IsNot Nothing Then imgAutoTimer.Stop() : imgAutoTimer.Dispose() : imgAutoTimer = Nothing
+        gHataliPinler.Clear()
+        imgViewerIndex = 0
+        gTestBitti = False
+        ImgLoad()
+    End Sub
+
     Private Sub ImgOlc_Click(sender As Object, e As EventArgs)
         If gTestBitti Then Exit Sub
         If gOlcGecisMesgul Then Exit Sub
@@ -321,6 +346,71 @@ Partial Public Class Form1
             imgViewerOlc.Text = "HATALI"
         End If
         imgViewerOlc.Invalidate() : imgViewerOlc.Refresh()
+    End Sub
+
+    ' Resme çift tıklama: büyük görüntüleyici (Form2 boyutları) + kendi butonları ve overlay
+    Private Sub ImgPb_DoubleClick(sender As Object, e As EventArgs)
+        Dim vs As New ViewerScope()
+        vs.MainForm = Me
+        vs.OverlayForm = New Form2()
+        vs.ViewerWidth = vs.OverlayForm.BigW
+        vs.ViewerHeight = vs.OverlayForm.BigH
+        Dim btnH As Integer = vs.OverlayForm.BigBtnH
+        Dim kenarW As Integer = vs.ViewerWidth \ 6
+        vs.ViewerForm = New Form()
+        vs.ViewerForm.Text = gTestSoketAdi
+        vs.ViewerForm.FormBorderStyle = FormBorderStyle.FixedSingle
+        vs.ViewerForm.MaximizeBox = False
+        vs.ViewerForm.StartPosition = FormStartPosition.CenterScreen
+        vs.ViewerForm.ClientSize = New Size(vs.ViewerWidth, vs.ViewerHeight)
+        vs.ViewerPicture = New PictureBox()
+        vs.ViewerPicture.SizeMode = PictureBoxSizeMode.Zoom
+        vs.ViewerPicture.BackColor = Color.White
+        vs.ViewerPicture.Bounds = New Rectangle(0, 0, vs.ViewerWidth, vs.ViewerHeight - btnH)
+        vs.ViewerPicture.Image = imgViewerPb.Image
+        vs.PrevButton = New Button()
+        vs.PrevButton.Text = "◄"
+        vs.PrevButton.Bounds = New Rectangle(0, vs.ViewerHeight - btnH, kenarW, btnH)
+        vs.PrevButton.Enabled = imgViewerPrev.Enabled
+        vs.OlcButton = New Button()
+        vs.OlcButton.Text = imgViewerOlc.Text
+        vs.OlcButton.Bounds = New Rectangle(kenarW, vs.ViewerHeight - btnH, vs.ViewerWidth - 2 * kenarW, btnH)
+        vs.OlcButton.BackColor = imgViewerOlc.BackColor
+        vs.OlcButton.ForeColor = Color.Black
+        vs.NextButton = New Button()
+        vs.NextButton.Text = "►"
+        vs.NextButton.Bounds = New Rectangle(vs.ViewerWidth - kenarW, vs.ViewerHeight - btnH, kenarW, btnH)
+        For Each b As Button In {vs.PrevButton, vs.OlcButton, vs.NextButton}
+            b.FlatStyle = FlatStyle.Flat
+            b.FlatAppearance.BorderSize = 0
+            b.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Bold)
+            vs.ViewerForm.Controls.Add(b)
+        Next
+        vs.PrevButton.BackColor = Tema.AmberPasifZemin : vs.PrevButton.ForeColor = Color.White
+        vs.NextButton.BackColor = Tema.AmberPasifZemin : vs.NextButton.ForeColor = Color.White
+        vs.ViewerForm.Controls.Add(vs.ViewerPicture)
+        AddHandler vs.PrevButton.Click, AddressOf vs.OnPrevButtonClick
+        AddHandler vs.OlcButton.Click, AddressOf vs.OnOlcButtonClick
+        AddHandler vs.NextButton.Click, AddressOf vs.OnNextButtonClick
+        ' Overlay canlı değeri gösterir, çift tıklanınca görüntüleyiciye döner
+        vs.OverlayForm.BoundaryForm = vs.ViewerForm
+        vs.OverlayForm.UpdateDisplay(Label8.Text, Label6.Text)
+        vs.SyncTimer = New Timer()
+        vs.SyncTimer.Interval = 200
+        AddHandler vs.SyncTimer.Tick, AddressOf vs.SyncViewerImage
+        AddHandler vs.SyncTimer.Tick, AddressOf vs.SyncOverlayPosition
+        ' Ana görüntüleyici kapanınca (imgViewerPb Nothing) büyük pencere de kapanır
+        vs.CloseTimer = New Timer()
+        vs.CloseTimer.Interval = 500
+        AddHandler vs.CloseTimer.Tick, Sub(s As Object, ev As EventArgs)
+                                           If imgViewerPb Is Nothing Then vs.ViewerForm.Close()
+                                       End Sub
+        AddHandler vs.ViewerForm.Shown, AddressOf vs.ShowOverlay
+        AddHandler vs.ViewerForm.FormClosed, AddressOf vs.HandleViewerClosed
+        AddHandler vs.ViewerForm.FormClosed, AddressOf vs.StopCloseTimer
+        vs.ViewerForm.Show(Me)
+        vs.SyncTimer.Start()
+        vs.CloseTimer.Start()
     End Sub
 
 End Class
