@@ -86,7 +86,7 @@ Public Class ViewerTests
                        Assert.Null(Ui.Uye(f, "gSecPanel"))
                    End Sub)
         Finally
-            Directory.Delete(Path.GetDirectoryName(p.Replace("\", "/")), True)
+            Directory.Delete(Application.StartupPath & "/KENDI_MENUM/MODELLER/IPHONE16", True)
         End Try
     End Sub
 
