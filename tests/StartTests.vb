@@ -2,6 +2,9 @@ Public Class StartTests
     <Fact>
     Public Sub J1_StartShowsAmberMenuAndNoDevice()
         Ui.Run(Sub()
+                   ' a fresh start without a device, whatever the tests before left
+                   Environment.SetEnvironmentVariable("VOBOX_HID_IN", "")
+                   WindowsApplication5.My.MyProject.Forms.Form1 = Nothing
                    Dim f = WindowsApplication5.My.MyProject.Forms.Form1
                    f.Show()
                    Ui.Pump(300)

@@ -17,6 +17,8 @@ Public Module Ui
             UiThread.SetApartmentState(ApartmentState.STA)
             UiThread.IsBackground = True
             UiThread.Start()
+            AddHandler AppDomain.CurrentDomain.DomainUnload, AddressOf Bitir
+            AddHandler AppDomain.CurrentDomain.ProcessExit, AddressOf Bitir
         End If
         Dim hata As Exception = Nothing
         Using bitti As New ManualResetEventSlim()
@@ -31,6 +33,19 @@ Public Module Ui
             If Not bitti.Wait(120000) Then Throw New TimeoutException("UI thread did not finish")
         End Using
         If hata IsNot Nothing Then Throw New Exception(hata.Message, hata)
+    End Sub
+
+    ' At the end of the run the UI thread closes its windows and ends, so the process can exit.
+    Private Sub Bitir(sender As Object, e As EventArgs)
+        If Isler.IsAddingCompleted Then Return
+        Isler.Add(Sub()
+                      KutuTimer.Stop()
+                      For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                          f.Dispose()
+                      Next
+                  End Sub)
+        Isler.CompleteAdding()
+        UiThread.Join(10000)
     End Sub
 
     Private Sub Dongu()

@@ -70,7 +70,7 @@ Public Class ViewerTests
                        Dim f = Frm()
                        If Not f.Button37.Visible Then CType(Ui.Uye(f, "gBtnST"), Button).PerformClick()
                        Assert.True(f.Button37.Visible)
-                       Ui.Uye(f, "IphoneModelBtn_Click", f.Button37, EventArgs.Empty)
+                       f.Button37.PerformClick()
                        Dim harita = CType(Ui.Uye(f, "gSecItemProgramli"), Dictionary(Of String, Boolean))
                        Dim liste = CType(Ui.Uye(f, "gSecList"), ListBox)
                        Assert.Equal(14, liste.Items.Count)

@@ -7,7 +7,7 @@ export MONO_IOMAP=all FONTCONFIG_FILE="$PWD/stubs/fonts.conf"
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 out=$(mktemp)
 set +e
-xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" tests/bin/Debug/net48/WindowsApplication5.Tests.dll -parallel none -noshadow "$@" | tee "$out"
+timeout 1500 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" tests/bin/Debug/net48/WindowsApplication5.Tests.dll -parallel none -noshadow -noappdomain "$@" | tee "$out"
 set -e
 total=$(grep -oE 'Total: [0-9]+' "$out" | tail -1 | grep -oE '[0-9]+')
 failed=$(grep -oE 'Failed: [0-9]+' "$out" | tail -1 | grep -oE '[0-9]+')
