@@ -291,17 +291,21 @@ Partial Public Class Form1
     End Sub
 
 
+    ' Sunucudaki surum dosyasini oku (sessiz kontrol ve Ayarlar GÜNCELLE ikisi de kullanir)
+    Private Function UzakSurumOku() As String
+        Dim req = CType(WebRequest.Create("https://updates.example/VOBOX2/version.txt"), HttpWebRequest)
+        req.Method = "GET" : req.Timeout = 8000
+        req.CachePolicy = New System.Net.Cache.RequestCachePolicy(System.Net.Cache.RequestCacheLevel.BypassCache)
+        Using resp As WebResponse = req.GetResponse()
+            Return New System.IO.StreamReader(resp.GetResponseStream(), System.Text.Encoding.UTF8).ReadToEnd().Trim()
+        End Using
+    End Function
+
     Private Sub CheckForUpdateSilently()
         Dim Ctx = SynchronizationContext.Current
         Task.Run(Sub()
             Try
-                Dim req = CType(WebRequest.Create("https://updates.example/VOBOX2/version.txt"), HttpWebRequest)
-                req.Method = "GET" : req.Timeout = 8000
-                req.CachePolicy = New System.Net.Cache.RequestCachePolicy(System.Net.Cache.RequestCacheLevel.BypassCache)
-                Dim remoteVer As String
-                Using resp As WebResponse = req.GetResponse()
-                    remoteVer = New System.IO.StreamReader(resp.GetResponseStream(), System.Text.Encoding.UTF8).ReadToEnd().Trim()
-                End Using
+                Dim remoteVer As String = UzakSurumOku()
                 If remoteVer <> Application.ProductVersion Then
                     Dim ur As DialogResult
                     If gLang Then
@@ -319,13 +323,7 @@ Partial Public Class Form1
     ' Ayarlar GÜNCELLE: surum dosyasini oku; ayni surumse bildir, degilse indirme onayi sor
     Public Function CheckUpdateAndConfirm() As Boolean
         Try
-            Dim req = CType(WebRequest.Create("https://updates.example/VOBOX2/version.txt"), HttpWebRequest)
-            req.Method = "GET" : req.Timeout = 8000
-            req.CachePolicy = New System.Net.Cache.RequestCachePolicy(System.Net.Cache.RequestCacheLevel.BypassCache)
-            Dim remoteVer As String
-            Using resp As WebResponse = req.GetResponse()
-                remoteVer = New System.IO.StreamReader(resp.GetResponseStream(), System.Text.Encoding.UTF8).ReadToEnd().Trim()
-            End Using
+            Dim remoteVer As String = UzakSurumOku()
             If remoteVer = APP_VERSION Then
                 MsgBox(IIf(gLang, "VOBOX güncel (" & APP_VERSION & ").", "VOBOX is up to date (" & APP_VERSION & ")."), MsgBoxStyle.Information)
                 Return False
