@@ -8,12 +8,7 @@ Partial Public Class Form1
     ''' can't tick again.
     ''' </summary>
     Private Sub ImgAutoTimer_Tick(sender As Object, e As EventArgs)
-        imgAutoTimer.Stop() : imgAutoTimer.Dispose() : imgAutoTimer = Nothing
-        If imgViewerIndex < pinList.Count - 1 Then
-            imgViewerIndex += 1 : ImgLoad()
-        Else
-            CloseImgViewer()
-        End If
+        ImgNext_Click(sender, e)
     End Sub
 
     ' ◄ : bir önceki pin
