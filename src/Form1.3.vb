@@ -227,6 +227,7 @@ Partial Public Class Form1
                     If Chr(BufferIn(2)) <> "8" Then Label1.Text = strDisplayData
                     Label7.Text = " "
                     If Chr(BufferIn(2)) <> "8" Then DataReadyFlag = True
+                    If DataProgress = False Then Label5.Text = Label1.Text
                 End If
 
             Else

@@ -10,8 +10,8 @@ Public Class Form1Tests
         Dim f = WindowsApplication5.My.MyProject.Forms.Form1
         Environment.SetEnvironmentVariable("VOBOX_HID_IN", Giris)
         Environment.SetEnvironmentVariable("VOBOX_HID_OUT", Cikis)
-        f.Show()
         File.Delete(Giris)
+        f.Show()
         Ui.PumpUntil(Function() f.Label2.Text = "Cihaz yok!", 3000)
         File.Delete(Cikis)
         File.WriteAllText(Giris, "")
@@ -57,14 +57,14 @@ Public Class Form1Tests
                        f.gSound = True : f.gSurekliOku = True
                        Besle("2"c, 48, "m"c, "   0550", Function() okundu("0550"))
                        Besle("2"c, 48, "m"c, "   0000", Function() okundu("kisa"))
+                       ' small screen: unit record, then the value record; integer now, point and decimal timed
+                       Besle("5"c, AscW("V"c), "0"c, "", Function() f.Label3.Text = "K.EKRAN")
+                       Besle("5"c, 48, "0"c, "    4.7", Function() okundu("4"))
+                       Assert.False(okundu("nokta"))
+                       Assert.True(Ui.PumpUntil(Function() okundu("nokta") AndAlso okundu("0007"), 2000))
                        ' negative volt: minus, number (x100 + 4000), unit once two ticks agree
                        Besle("1"c, 48, "W"c, "   5.12", Function() okundu("volt"))
                        Assert.True(okundu("eksi") AndAlso okundu("4512"))
-                       ' decimal reading outside the meter modes: integer now, point and decimal timed
-                       Besle("1"c, 48, "V"c, "    4.7", Function() f.Label8.Text = "4.70")
-                       Besle("5"c, AscW("V"c), "0"c, "", Function() okundu("4"))
-                       Assert.False(okundu("nokta"))
-                       Assert.True(Ui.PumpUntil(Function() okundu("nokta") AndAlso okundu("0007"), 2000))
                        f.gSound = False
                        Besle("2"c, 48, "m"c, "   0917", Function() f.Label8.Text = "917")
                        Ui.Pump(3500)
