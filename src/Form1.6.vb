@@ -237,7 +237,11 @@ Partial Public Class Form1
     Private Sub SunucuyaKartlariTazele()
         Try
             System.Threading.Tasks.Task.Run(Sub()
-                                            End Sub)
+                For Each klasor In Directory.GetDirectories(Path.Combine(Application.StartupPath, "Atlas"))
+                    UploadAtlasKarti(Path.GetFileName(klasor), File.ReadAllText(Path.Combine(klasor, "pinler.txt")))
+                    UploadAtlasFoto(Path.GetFileName(klasor), Path.Combine(klasor, "foto.jpg"))
+                Next
+            End Sub)
         Catch
         End Try
     End Sub

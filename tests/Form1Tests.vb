@@ -158,13 +158,30 @@ Public Class Form1Tests
         Dim atlas As String = Path.Combine(Application.StartupPath, "Atlas")
         Dim log As String = Path.Combine(atlas, "yukleme_hatalari.log")
         Dim yeni As Boolean = Not Directory.Exists(atlas)
-        Directory.CreateDirectory(atlas)
+        Dim kartlar() As String = {"KartJ15a", "KartJ15b"}
+        For Each kart In kartlar
+            Directory.CreateDirectory(Path.Combine(atlas, kart))
+            File.WriteAllText(Path.Combine(atlas, kart, "pinler.txt"), "TP1~0.5~1-10-10-8-8")
+        Next
+        ' Skip lines of the log; the refresh writes them from its own task.
+        Dim atlanan = Function()
+                          Try
+                              Return File.ReadAllLines(log).Where(Function(l) l.Contains("Pinler.txt yuklemesi atlandi (KartJ15")).ToList()
+                          Catch ex As IOException
+                              Return New List(Of String)
+                          End Try
+                      End Function
         Try
             Ui.Run(Sub()
                        Dim f = Takili()
+                       ' card refresh on connect without a serial: one skipped upload per card
                        Ui.Uye(f, "gReceivedSN", "")
-                       f.UploadAtlasKarti("KartJ15", "TP1-0.5")
-                       Assert.Contains("Pinler.txt yuklemesi atlandi (KartJ15)", File.ReadAllText(log))
+                       Ui.Uye(f, "SunucuyaKartlariTazele")
+                       Assert.True(Ui.PumpUntil(Function() atlanan().Count >= 2, 3000))
+                       Ui.Pump(300)
+                       For Each kart In kartlar
+                           Assert.Single(atlanan(), Function(l) l.Contains("(" & kart & ")"))
+                       Next
                        ' GÜNCELLE: the version check fails, so no download starts
                        f.Button12.PerformClick()
                        Dim ayar = DirectCast(Ui.Uye(f, "settingsForm"), WindowsApplication5.Form3)
@@ -181,6 +198,9 @@ Public Class Form1Tests
                    End Sub)
         Finally
             If yeni Then Directory.Delete(atlas, True) Else File.Delete(log)
+            For Each kart In kartlar.Where(Function(k) Not yeni)
+                Directory.Delete(Path.Combine(atlas, kart), True)
+            Next
         End Try
     End Sub
 
