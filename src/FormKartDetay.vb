@@ -200,6 +200,7 @@ Partial Public Class FormKartDetay
         Me.KeyPreview = True
         AddHandler Me.Shown, Sub() pic.Focus()
         AddHandler Me.KeyDown, AddressOf FormKartDetay_KeyDown
+        AddHandler Me.FormClosing, Sub() If programlamaModuAktif Then ProgramlamaBitir()
 
         YukleFotoVePinler()
 
@@ -751,6 +752,7 @@ Partial Public Class FormKartDetay
         KaydedildiBildirimiGoster(kaydedilenAd & " kaydedildi: " & kaydedilenDeger)
 
         ' The 900 ms pause lets the notice be read before the view moves to the next point.
+        If gecisTimer IsNot Nothing Then gecisTimer.Stop() : gecisTimer.Dispose()
         gecisTimer = New Timer
         gecisTimer.Interval = 900
         AddHandler gecisTimer.Tick, Sub()

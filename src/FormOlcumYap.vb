@@ -675,6 +675,7 @@ Partial Public Class FormOlcumYap
         SeslendirSonuc(okunanDeger, esitlikMi)
 
         ' Bir sonraki TP'ye gecmeden once sonucu gormek icin kisa bir bekleme.
+        If gecisTimer IsNot Nothing Then gecisTimer.Stop() : gecisTimer.Dispose()
         gecisTimer = New Timer()
         gecisTimer.Interval = 1600
         AddHandler gecisTimer.Tick, Sub()
@@ -687,6 +688,7 @@ Partial Public Class FormOlcumYap
     Private Sub SeslendirSonuc(okunan As String, uygunMu As Boolean)
         If anaForm Is Nothing OrElse anaForm.IsDisposed Then Return
         anaForm.SeslendirDiyotDegeri(okunan)
+        If sesTimer IsNot Nothing Then sesTimer.Stop() : sesTimer.Dispose()
         sesTimer = New Timer()
         ' The pass or fail sound follows the spoken reading by 550 ms so the two do not overlap.
         sesTimer.Interval = 550

@@ -41,9 +41,9 @@ Public Class AtlasTests
     End Sub
 
     Private Sub Olc()
-        ' The device's OLC key: Form1.OnRead raises OlcButonBasildi.
+        ' The device's OLC key: Form1.OnRead raises OlcButonBasildi (nothing when no window listens).
         Dim d = CType(Ui.Uye(WindowsApplication5.My.MyProject.Forms.Form1, "OlcButonBasildiEvent"), [Delegate])
-        d.DynamicInvoke()
+        d?.DynamicInvoke()
     End Sub
 
     Private Function Menu(tile As Control, yazi As String) As ToolStripItem
@@ -131,6 +131,23 @@ Public Class AtlasTests
                    Assert.Equal(2, s.Length)
                    Assert.Matches("^TP1~~1-\d+-\d+-28-28$", s(0))
                    Assert.Matches("^TP2~~1-\d+-\d+-28-28$", s(1))
+
+                   ' Programla: two OLC presses within the pause move on by one TP and stay there;
+                   ' closing with the title strip's close ends programming, so a later OLC stores nothing.
+                   Dim sonIndex As Object = Nothing
+                   Acilinca(Function(f) TypeOf f Is FormKartDetay,
+                            Sub(f)
+                                ana.Label8.Text = "111" : Olc() : Olc()
+                                Ui.PumpUntil(Function() Ui.Uye(f, "programIndex").Equals(1), 3000)
+                                Ui.Pump(2000)
+                                sonIndex = Ui.Uye(f, "programIndex")
+                                Ui.Uye(Ui.Uye(f, "btnKapat"), "OnClick", EventArgs.Empty)
+                            End Sub)
+                   Menu(flow.Controls(0), "Programla").PerformClick()
+                   Assert.Equal(1, CInt(sonIndex))
+                   s = Satirlar("P")
+                   ana.Label8.Text = "999" : Olc()
+                   Assert.Equal(s, Satirlar("P"))
 
                    ' Programla: each OLC stores the main form's live reading (Label8) in the TP.
                    Dim bitti = False
