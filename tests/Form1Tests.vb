@@ -197,10 +197,14 @@ Public Class Form1Tests
                        Assert.True(Ui.Mesajlar.Any(Function(m) m.StartsWith("İndirme hatası") OrElse m.StartsWith("Download error")))
                    End Sub)
         Finally
-            If yeni Then Directory.Delete(atlas, True) Else File.Delete(log)
-            For Each kart In kartlar.Where(Function(k) Not yeni)
-                Directory.Delete(Path.Combine(atlas, kart), True)
-            Next
+            If yeni Then
+                Directory.Delete(atlas, True)
+            Else
+                File.Delete(log)
+                For Each kart In kartlar
+                    Directory.Delete(Path.Combine(atlas, kart), True)
+                Next
+            End If
         End Try
     End Sub
 
