@@ -456,7 +456,7 @@ Public Class Form3
         pbGuncelle.Visible = True
         tmpSetupYolu = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "VoBox_Setup.exe")
         wcGuncelle.Proxy = Nothing
-        wcGuncelle.DownloadFileAsync(New Uri("http://alsavo.com/VOBOX2/VoBox_Setup.exe"), tmpSetupYolu)
+        wcGuncelle.DownloadFileAsync(New Uri("https://alsavo.com/VOBOX2/VoBox_Setup.exe"), tmpSetupYolu)
     End Sub
 
     Private Sub WcGuncelle_ProgressChanged(sender As Object, e As System.Net.DownloadProgressChangedEventArgs) Handles wcGuncelle.DownloadProgressChanged
@@ -494,7 +494,7 @@ Public Class Form3
         pbSesIndir.Visible = True
         tmpMp3Yolu = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "Vobox2_mp3.exe")
         wcSesIndir.Proxy = Nothing
-        wcSesIndir.DownloadFileAsync(New Uri("http://alsavo.com/VOBOX2/Vobox2_mp3.exe"), tmpMp3Yolu)
+        wcSesIndir.DownloadFileAsync(New Uri("https://alsavo.com/VOBOX2/Vobox2_mp3.exe"), tmpMp3Yolu)
     End Sub
 
     Private Sub WcSesIndir_ProgressChanged(sender As Object, e As System.Net.DownloadProgressChangedEventArgs) Handles wcSesIndir.DownloadProgressChanged
