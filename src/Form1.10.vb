@@ -27,6 +27,7 @@ Partial Public Class Form1
     Friend Class PinSoundSequence
         Public Owner As Form1
         Public DecimalValue As Long
+        Public LeadingZeros As Integer
         Public PointSound As String
         Public FirstTimer As Timer
         Public SecondTimer As Timer
@@ -42,6 +43,13 @@ Partial Public Class Form1
         End Sub
 
         Public Sub SecondTimer_Tick(ts As Object, te As EventArgs)
+            ' Each zero before the decimal number plays on a tick of its own, 450 ms apart.
+            If LeadingZeros > 0 Then
+                LeadingZeros -= 1
+                If Owner.gSound Then Owner.SafePlay(Application.StartupPath & "\mp3\" & IIf(Owner.gLang, "0000", "2000") & ".wav")
+                SecondTimer.Interval = 450
+                Exit Sub
+            End If
             SecondTimer.Stop()
             SecondTimer.Dispose()
             If Owner.gSound Then Owner.SafePlay(Application.StartupPath & "\mp3\" & Format(DecimalValue, "0000") & ".wav")
@@ -468,7 +476,7 @@ Partial Public Class Form1
             Public Scope As ViewerScope
 
             ''' <summary>
-            ''' Same steps as PrevTimerState, but the Next button's enabled state is refreshed.
+            ''' Same steps as PrevTimerState, and the Next button's enabled state is refreshed too.
             ''' </summary>
             Public Sub OnNextTimerTick(ts As Object, te As EventArgs)
                 NextTimer.Stop()
@@ -478,6 +486,7 @@ Partial Public Class Form1
                 End If
                 Scope.OlcButton.Text = Scope.MainForm.imgViewerOlc.Text
                 Scope.OlcButton.BackColor = Scope.MainForm.imgViewerOlc.BackColor
+                Scope.PrevButton.Enabled = Scope.MainForm.imgViewerPrev.Enabled
                 Scope.NextButton.Enabled = Scope.MainForm.imgViewerNext.Enabled
             End Sub
         End Class

@@ -226,6 +226,8 @@ Partial Public Class Form1
 
                     sira.DecimalValue = tmpintpost
                     If Not gLang Then sira.DecimalValue += 2000
+                    ' Zeros right after the point are kept: "4.07" is spoken 4, point, 0, 7.
+                    If tmpintpost <> 0 Then sira.LeadingZeros = Len(tmp(1)) - Len(tmp(1).TrimStart("0"c))
                     sira.PointSound = IIf(gLang, "nokta", "EnNokta")
                     sira.FirstTimer = New Timer
                     sira.FirstTimer.Interval = 450
@@ -514,13 +516,13 @@ Partial Public Class Form1
 
         On Error Resume Next
 
-        ' This sends the same "$MD" command as GonderDiyotModuKomutu. Bytes 4 and 6 to 13 are
-        ' zeroed, and byte 5 keeps what the previous write left there.
+        ' This sends the same "$MD" command as GonderDiyotModuKomutu, with bytes 4 to 13 zeroed.
         BufferOut(0) = 0 'byte
         BufferOut(1) = &H24 '$
         BufferOut(2) = &H4D 'm  
         BufferOut(3) = &H44 'd
         BufferOut(4) = 0
+        BufferOut(5) = 0
         'Önceki modun bytelarını temizle
         BufferOut(6) = 0
         BufferOut(7) = 0

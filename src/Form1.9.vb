@@ -68,8 +68,8 @@ Partial Public Class Form1
             If olculenFixed = "0000" OrElse olculenFixed = "00" OrElse olculenFixed = "0" Then olculenFixed = "000"
             pinList(imgViewerIndex)(1) = olculenFixed
             Dim sonPin As Boolean = (imgViewerIndex = pinList.Count - 1)
-            ' A failure while writing the file or the registry is ignored. The button still shows
-            ' KAYDEDILDI and the steps go on.
+            ' A failure while writing the file or the registry is shown, and the pin stays on
+            ' screen unsaved, so OLC can be pressed again.
             Try
                 ' The last pin gets one extra slot for the "#PROGRAMLANDI:" line with a timestamp,
                 ' so the file is rewritten whole on every press.
@@ -81,7 +81,9 @@ Partial Public Class Form1
                 File.WriteAllLines(gKendiMenumTxtPath, lines)
                 My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\VoBox", "MenuDegisti", "1")
                 MarkFileChanged(gKendiMenumTxtPath)
-            Catch
+            Catch ex As Exception
+                MsgBox(IIf(gLang, "Kaydedilemedi: ", "Could not save: ") & ex.Message, MsgBoxStyle.Critical, "KENDI MENUM")
+                Exit Sub
             End Try
             imgViewerOlc.BackColor = Color.FromArgb(60, 120, 180)
             imgViewerOlc.ForeColor = Color.White
@@ -132,11 +134,11 @@ Partial Public Class Form1
         If gKaydetModu Then
             If gSound Then SafePlay(Application.StartupPath & "\mp3\ok.wav")
             If imgViewerIndex < pinList.Count - 1 Then
-                imgViewerIndex += 1
+                imgViewerIndex += 1 : gOlcGecisMesgul = True
                 Dim t As New Timer
                 t.Interval = 800
                 AddHandler t.Tick, Sub(s As Object, ev As EventArgs)
-                                       t.Stop() : t.Dispose() : ImgLoad()
+                                       t.Stop() : t.Dispose() : gOlcGecisMesgul = False : ImgLoad()
                                    End Sub
                 t.Start()
             End If
@@ -205,11 +207,13 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub OlcSonrakiPin()
         If imgViewerIndex < pinList.Count - 1 Then
-            imgViewerIndex += 1
+            ' As in programming, the busy flag stops a second press from judging the pin that
+            ' isn't shown yet.
+            imgViewerIndex += 1 : gOlcGecisMesgul = True
             Dim t As New Timer
             t.Interval = 800
             AddHandler t.Tick, Sub(s As Object, ev As EventArgs)
-                                   t.Stop() : t.Dispose() : ImgLoad()
+                                   t.Stop() : t.Dispose() : gOlcGecisMesgul = False : ImgLoad()
                                End Sub
             t.Start()
         Else

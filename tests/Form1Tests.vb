@@ -43,7 +43,7 @@ Public Class Form1Tests
     Public Sub J4_TimerAsksForTheWavOfEachReading()
         Dim mp3 As String = Path.Combine(Application.StartupPath, "mp3")
         Dim yeni As Boolean = Not Directory.Exists(mp3)
-        Dim adlar() As String = {"0550", "kisa", "eksi", "4512", "volt", "4", "nokta", "0007", "0917"}
+        Dim adlar() As String = {"0550", "kisa", "eksi", "4512", "volt", "4", "nokta", "0007", "0000", "0917"}
         Directory.CreateDirectory(mp3)
         ' Empty WAVs: opened (access time moves) but nothing plays, also on Mono without a sound card.
         For Each ad In adlar
@@ -62,6 +62,8 @@ Public Class Form1Tests
                        Besle("5"c, 48, "0"c, "    4.7", Function() okundu("4"))
                        Assert.False(okundu("nokta"))
                        Assert.True(Ui.PumpUntil(Function() okundu("nokta") AndAlso okundu("0007"), 2000))
+                       ' a zero right after the point is spoken before the 7
+                       Besle("5"c, 48, "0"c, "   4.07", Function() okundu("0000"))
                        ' negative volt: minus, number (x100 + 4000), unit once two ticks agree
                        Besle("1"c, 48, "W"c, "   5.12", Function() okundu("volt"))
                        Assert.True(okundu("eksi") AndAlso okundu("4512"))

@@ -103,8 +103,13 @@ Public Class ViewerTests
                        Assert.True(Ui.PumpUntil(Function() pb.Image IsNot Nothing, 5000), "picture did not arrive")
                        Assert.Equal(40, pb.Image.Width)
                        Assert.Contains("PIN 1 - 500", OlcBtn(f).Text)
-                       ' in tolerance / out of tolerance / OPEN / GND pin read open
-                       Assert.Equal("DOGRU", Olc(f, "540"))
+                       ' in tolerance; a second press before pin 2 shows judges nothing
+                       f.Label8.Text = "540" : OlcBtn(f).PerformClick()
+                       f.Label8.Text = "600" : OlcBtn(f).PerformClick()
+                       Assert.Equal("DOGRU", OlcBtn(f).Text)
+                       Assert.Equal(1, Ui.Uye(f, "imgViewerIndex"))
+                       Assert.True(Ui.PumpUntil(Function() OlcBtn(f).Text.Contains("PIN 2 "), 3000))
+                       ' out of tolerance / OPEN / GND pin read open
                        Assert.Equal("HATALI", Olc(f, "600"))
                        Assert.Equal("DOGRU", Olc(f, "OPEN."))
                        Assert.Equal("HATALI", Olc(f, "OPEN"))
@@ -136,8 +141,11 @@ Public Class ViewerTests
                        Assert.Same(pb.Image, buyuk.Controls.OfType(Of PictureBox).First().Image)
                        Assert.True(Application.OpenForms.OfType(Of WindowsApplication5.Form2).Any(Function(o) o.Visible))
                        Dim bBtn = buyuk.Controls.OfType(Of Button).ToList()
+                       Dim bPrev = bBtn.First(Function(b) b.Text = "◄")
+                       Assert.False(bPrev.Enabled)
                        bBtn.First(Function(b) b.Text = "►").PerformClick()
                        Assert.Equal(1, Ui.Uye(f, "imgViewerIndex"))
+                       Assert.True(Ui.PumpUntil(Function() bPrev.Enabled, 1000))
                        f.Label8.Text = "500"
                        Dim bOlc = bBtn.First(Function(b) b.Text <> "►" AndAlso b.Text <> "◄")
                        bOlc.PerformClick()
@@ -164,7 +172,15 @@ Public Class ViewerTests
                        Dim f = Frm()
                        f.gSound = False : f.gKendiMenum = True : f.gKaydetModu = True
                        Ac(f, "VIEWERTEST", "JV2")
+                       ' a TXT that can't be written: the error is shown, the pin stays unsaved
                        f.Label8.Text = "512"
+                       Using kilit As New FileStream(p, FileMode.Open, FileAccess.Read, FileShare.None)
+                           Ui.Mesajlar.Clear()
+                           OlcBtn(f).PerformClick()
+                       End Using
+                       Assert.Contains(Ui.Mesajlar, Function(m) m.StartsWith("Kaydedilemedi"))
+                       Assert.DoesNotContain("KAYDEDILDI", OlcBtn(f).Text)
+                       Assert.Equal(0, Ui.Uye(f, "imgViewerIndex"))
                        OlcBtn(f).PerformClick()
                        Assert.Contains("KAYDEDILDI: 512", OlcBtn(f).Text)
                        Assert.True(Ui.PumpUntil(Function() OlcBtn(f).Text.Contains("PIN 2 "), 3000))
