@@ -546,6 +546,7 @@ Partial Public Class Form1
         BufferOut(2) = &H45
         BufferOut(3) = &H30 'kapali acilis suresi
         BufferOut(4) = 0
+        BufferOut(5) = 0
         BufferOut(6) = 0
         BufferOut(7) = 0
         BufferOut(8) = 0

@@ -90,6 +90,7 @@ Partial Public Class Form1
         BufferOut(2) = &H4D
         BufferOut(3) = &H56
         BufferOut(4) = &H0
+        BufferOut(5) = &H0
         BufferOut(6) = &H0
         BufferOut(7) = &H0
         BufferOut(8) = &H0
@@ -153,6 +154,7 @@ Partial Public Class Form1
         BufferOut(2) = &H4C
         BufferOut(3) = &H30
         BufferOut(4) = &H0
+        BufferOut(5) = &H0
         BufferOut(6) = &H0
         BufferOut(7) = &H0
         BufferOut(8) = &H0
@@ -176,6 +178,7 @@ Partial Public Class Form1
         BufferOut(2) = &H52
         BufferOut(3) = &H30
         BufferOut(4) = &H0
+        BufferOut(5) = &H0
         BufferOut(6) = &H0
         BufferOut(7) = &H0
         BufferOut(8) = &H0
@@ -265,6 +268,7 @@ Partial Public Class Form1
         BufferOut(2) = &H4D
         BufferOut(3) = &H43
         BufferOut(4) = &H0
+        BufferOut(5) = &H0
         BufferOut(6) = &H0
         BufferOut(7) = &H0
         BufferOut(8) = &H0
@@ -298,6 +302,7 @@ Partial Public Class Form1
         BufferOut(2) = &H4D
         BufferOut(3) = &H4B
         BufferOut(4) = &H0
+        BufferOut(5) = &H0
         BufferOut(6) = &H0
         BufferOut(7) = &H0
         BufferOut(8) = &H0
@@ -310,11 +315,9 @@ Partial Public Class Form1
 
         ' Buton metnini degistir
         If gLang Then
-            ' The toggle decides its direction from the current Button9 text, so the text must
-            ' match these literals exactly. If gLang changed since the last click, the text is in
-            ' the other language and the Else branch runs. For example, "S.S" under Turkish
-            ' switches to "K.E".
-            If Button9.Text = "K.E" Then
+            ' The toggle decides its direction from the current Button9 text, in either language,
+            ' so a text left from before a language change still toggles the right way.
+            If Button9.Text = "K.E" OrElse Button9.Text = "S.S" Then
                 Button9.Text = "B.E"
                 Button2.Text = "BÜYÜK EKRAN"
                 Label2.Text = "BUYUK EKRAN"
@@ -324,7 +327,7 @@ Partial Public Class Form1
                 Label2.Text = "KUCUK EKRAN"
             End If
         Else
-            If Button9.Text = "S.S" Then
+            If Button9.Text = "S.S" OrElse Button9.Text = "K.E" Then
                 Button9.Text = "L.S"
                 Button2.Text = "LARGE SCREEN"
                 Label2.Text = "LARGE SCREEN"
@@ -452,7 +455,8 @@ Partial Public Class Form1
         For i As Integer = 4 To 13
             BufferOut(i) = &H0
         Next
-        HIDDLLInterface.hidWriteEx(VendorID, ProductID, BufferOut(0))
+        ' A write that fails (no meter) leaves the panel open: the device kept its old offset.
+        If Not HIDDLLInterface.hidWriteEx(VendorID, ProductID, BufferOut(0)) Then Exit Sub
 
         ' Paneli kapat
         PanelVoltKal.Visible = False

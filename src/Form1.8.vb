@@ -22,6 +22,7 @@ Partial Public Class Form1
         ' panel is shown.
         If gSecPanel IsNot Nothing Then
             Me.Controls.Remove(gSecPanel)
+            gSecPanel.Dispose()
             gSecPanel = Nothing
         End If
         gSecPanel = New Panel()
@@ -190,6 +191,7 @@ Partial Public Class Form1
         gSelectedIphoneModel = ""
         If gSecPanel IsNot Nothing Then
             Me.Controls.Remove(gSecPanel)
+            gSecPanel.Dispose()
             gSecPanel = Nothing
         End If
         ResetModelButtons()
@@ -354,6 +356,7 @@ Partial Public Class Form1
             wc.Headers.Add("Pragma", "no-cache")
             AddHandler wc.DownloadDataCompleted, New System.Net.DownloadDataCompletedEventHandler(
                 Sub(sender2 As Object, args As System.Net.DownloadDataCompletedEventArgs)
+                    wc.Dispose()
                     If args.Error IsNot Nothing OrElse args.Cancelled OrElse args.Result Is Nothing Then
                         Return
                     End If

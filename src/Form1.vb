@@ -134,7 +134,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Declare Function sndPlaySound Lib "winmm.dll" Alias "sndPlaySoundA" (ByVal _
                  lpszSoundName As String, ByVal _
-                 uflags As Long) As Long
+                 uflags As Integer) As Integer
     Private Const SND_ASYNC As Integer = &H1
     ''' <summary>
     ''' With SND_SYNC the call returns only after the sound has finished, so a call from the UI

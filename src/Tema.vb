@@ -196,8 +196,7 @@ Module Tema
             Using kalem As New Pen(renk, 1.6F * s)
                 g.DrawEllipse(kalem, 2 * s, 2 * s, 20 * s, 20 * s)
             End Using
-            Using br As New SolidBrush(renk)
-                Dim font As New Font("Arial", 10 * s, FontStyle.Regular)
+            Using br As New SolidBrush(renk), font As New Font("Arial", 10 * s, FontStyle.Regular)
                 Using sf As New StringFormat()
                     sf.Alignment = StringAlignment.Center
                     sf.LineAlignment = StringAlignment.Center
