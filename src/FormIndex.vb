@@ -318,7 +318,9 @@ Public Class FormIndex
         Try
             IO.Directory.Delete(IO.Path.Combine(kartlarKlasoru, kartAdi), True)
         Catch ex As Exception
+            ' The card stays, so its server backup is kept too.
             MsgBox("Silinemedi: " & ex.Message, MsgBoxStyle.Critical)
+            Return
         End Try
         ' Sunucudaki yedegi de sil
         If anaForm IsNot Nothing AndAlso Not anaForm.IsDisposed Then
@@ -347,11 +349,11 @@ Public Class FormIndex
         Dim toplam As Integer = 0
         Dim cizili As Integer = 0
 
-        ' Only the part before the first '-' is read, split on '~'. A line counts only when its
+        ' Only the part before the coordinates is read, split on '~'. A line counts only when its
         ' third part is "1", and it is marked when its second part is non-blank.
         For Each dosyaSatri In IO.File.ReadAllLines(dosyaPinleri)
             If dosyaSatri.Trim() = "" Then Continue For
-            Dim alanlar = dosyaSatri.Split("-"c)
+            Dim alanlar = PinSatiriBol(dosyaSatri)
             If alanlar.Length < 1 Then Continue For
             Dim kod = alanlar(0).Split("~"c)
 

@@ -218,9 +218,9 @@ Partial Public Class FormKartDetay
         If File.Exists(pinlerYolu) Then
             For Each satir As String In File.ReadAllLines(pinlerYolu)
                 If satir.Trim() = "" Then Continue For
-                ' Line format is Ad~Deger~Tip-X-Y-W-H, split on '-' first. Lines with fewer than
-                ' five fields are skipped, and a non-numeric coordinate makes CInt throw.
-                Dim p() As String = satir.Split("-"c)
+                ' Line format is Ad~Deger~Tip-X-Y-W-H, split on the '-' after Tip. Lines with fewer
+                ' than five fields are skipped, and a non-numeric coordinate makes CInt throw.
+                Dim p() As String = PinSatiriBol(satir)
                 If p.Length >= 5 Then
                     Dim pin As New PinIsaret
                     Dim adDeger() As String = p(0).Split("~"c)
@@ -449,8 +449,9 @@ Partial Public Class FormKartDetay
             yeniPin.Ad = "TP" & tpSayaci
             yeniPin.Deger = ""
             yeniPin.TipTP = True
-            yeniPin.X = orijinalTiklama.X - TP_YARICAP
-            yeniPin.Y = orijinalTiklama.Y - TP_YARICAP
+            ' Held at 0 by the top or left edge: a negative number would add a '-' field to the line.
+            yeniPin.X = Math.Max(0, orijinalTiklama.X - TP_YARICAP)
+            yeniPin.Y = Math.Max(0, orijinalTiklama.Y - TP_YARICAP)
             yeniPin.W = TP_YARICAP * 2
             yeniPin.H = TP_YARICAP * 2
             pinler.Add(yeniPin)
@@ -665,7 +666,7 @@ Partial Public Class FormKartDetay
     End Sub
     ''' <summary>
     ''' Undoes what btnProgramlama_Click started: the delayed zoom, the main-form subscription, the
-    ''' reading timer and the button state.
+    ''' reading timer, a pending OLC pause and the button state.
     ''' </summary>
     Private Sub ProgramlamaBitir()
         programlamaModuAktif = False
@@ -683,6 +684,8 @@ Partial Public Class FormKartDetay
             olcumTimer.Stop()
             olcumTimer = Nothing
         End If
+        ' An OLC pause still running would move on to the next point after programming ended.
+        If gecisTimer IsNot Nothing Then gecisTimer.Stop()
         Tema.UygulaFlatButon(btnProgramlama, Color.FromArgb(120, 90, 20), Color.White)
         btnProgramlama.Text = "PROGRAMLAMA"
         pic.Invalidate()

@@ -207,7 +207,7 @@ Partial Public Class FormOlcumYap
                 ' Expected line layout is name~reference~flag-X-Y-W-H, for example
                 ' "TP3~0.550~1-120-340-24-24". X, Y, W and H are in original image pixels. Extra
                 ' fields after H are ignored here but kept when the reference is edited.
-                Dim ana = satir.Split("-"c)
+                Dim ana = PinSatiriBol(satir)
                 If ana.Length >= 5 Then
                     Dim baslik = ana(0).Split("~"c)
                     ' A line counts as active only when it has a third header field equal to "1".
@@ -564,7 +564,7 @@ Partial Public Class FormOlcumYap
             Dim bulunduMu As Boolean = False
             For i = 0 To satirlar.Length - 1
                 If satirlar(i).Trim() = "" Then Continue For
-                Dim ana = satirlar(i).Split("-"c)
+                Dim ana = PinSatiriBol(satirlar(i))
                 If ana.Length < 5 Then Continue For
                 Dim anaBaslik = ana(0).Split("~"c)
                 ' The first line with the same name is rewritten, whether or not that line is
@@ -611,7 +611,7 @@ Partial Public Class FormOlcumYap
         testBittiMi = False
         index = 0
         zoomFactor = HesaplaFitZoom()
-        pic.Size = New Size(CInt(orijinalResim.Width * zoomFactor), CInt(orijinalResim.Height * zoomFactor))
+        If orijinalResim IsNot Nothing Then pic.Size = New Size(CInt(orijinalResim.Width * zoomFactor), CInt(orijinalResim.Height * zoomFactor))
         If anaForm IsNot Nothing AndAlso Not anaForm.IsDisposed Then
             ' The handler was removed when the previous test finished. Removing before adding
             ' keeps a single subscription when the test had not finished.
@@ -629,7 +629,7 @@ Partial Public Class FormOlcumYap
         ' the last TP.
         index = ((index + yon) Mod tpler.Count + tpler.Count) Mod tpler.Count
         zoomFactor = HesaplaFitZoom()
-        pic.Size = New Size(CInt(orijinalResim.Width * zoomFactor), CInt(orijinalResim.Height * zoomFactor))
+        If orijinalResim IsNot Nothing Then pic.Size = New Size(CInt(orijinalResim.Width * zoomFactor), CInt(orijinalResim.Height * zoomFactor))
         OverlayGuncelle(True)
         ' Her yeni TP icin yeniden baslangic zoom yap.
         BaslangicOdakliZoomBaslat()
@@ -723,7 +723,7 @@ Partial Public Class FormOlcumYap
         Next
         index = yeniIndex
         zoomFactor = HesaplaFitZoom()
-        pic.Size = New Size(CInt(orijinalResim.Width * zoomFactor), CInt(orijinalResim.Height * zoomFactor))
+        If orijinalResim IsNot Nothing Then pic.Size = New Size(CInt(orijinalResim.Width * zoomFactor), CInt(orijinalResim.Height * zoomFactor))
         OverlayGuncelle(True)
         ' Her yeni TP kendi zoom animasyonuna baslasin.
         BaslangicOdakliZoomBaslat()
@@ -747,7 +747,7 @@ Partial Public Class FormOlcumYap
 
         ' Zoom'u sifirla.
         zoomFactor = HesaplaFitZoom()
-        pic.Size = New Size(CInt(orijinalResim.Width * zoomFactor), CInt(orijinalResim.Height * zoomFactor))
+        If orijinalResim IsNot Nothing Then pic.Size = New Size(CInt(orijinalResim.Width * zoomFactor), CInt(orijinalResim.Height * zoomFactor))
 
         ' Bitis sesi
         If anaForm IsNot Nothing AndAlso Not anaForm.IsDisposed AndAlso anaForm.gSound Then anaForm.SafePlayPublic(If(anaForm.gLang, "son", "enson"))
@@ -899,6 +899,10 @@ Partial Public Class FormOlcumYap
     ''' </summary>
     Private Sub FormOlcumYap_FormClosing(sender As Object, e As FormClosingEventArgs)
         If olcumTimer IsNot Nothing Then olcumTimer.Stop()
+        ' A pending move to the next TP, result sound or report must not run on the closed form.
+        If gecisTimer IsNot Nothing Then gecisTimer.Stop()
+        If sesTimer IsNot Nothing Then sesTimer.Stop()
+        If raporTimer IsNot Nothing Then raporTimer.Stop()
         If baslangicZoomTimer IsNot Nothing Then
             baslangicZoomTimer.Stop()
             RemoveHandler baslangicZoomTimer.Tick, AddressOf BaslangicZoomTimer_Tick

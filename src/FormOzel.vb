@@ -126,4 +126,14 @@ Public Class FormOzel
         End Using
         g.Restore(durum)
     End Sub
+
+    ''' <summary>
+    ''' Splits a pinler.txt line (Ad~Deger~Tip-X-Y-W-H) on '-' from the first '-' after the last
+    ''' '~' on, so a minus in the value, as in "TP1~-12~1-10-10-28-28", stays in the first field.
+    ''' </summary>
+    Protected Shared Function PinSatiriBol(satir As String) As String()
+        Dim ayrac As Integer = satir.IndexOf("-"c, Math.Max(0, satir.LastIndexOf("~"c)))
+        If ayrac < 0 Then Return {satir}
+        Return {satir.Substring(0, ayrac)}.Concat(satir.Substring(ayrac + 1).Split("-"c)).ToArray()
+    End Function
 End Class

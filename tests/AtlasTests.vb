@@ -99,9 +99,25 @@ Public Class AtlasTests
                    Assert.Equal("iPhone X", IO.File.ReadAllText(IO.Path.Combine(Klasor, "Kart C", "model.txt")))
                    Assert.Equal("Kart C", IO.File.ReadAllLines(IO.Path.Combine(Klasor, "sira.txt"))(17))
 
+                   ' A folder that can't be removed (an immutable file) keeps its server backup; without
+                   ' a serial the server delete only leaves its skip line in the log.
+                   Ui.Uye(WindowsApplication5.My.MyProject.Forms.Form1, "gReceivedSN", "")
+                   Dim log = IO.Path.Combine(Klasor, "yukleme_hatalari.log")
+                   Dim kilitli = IO.Path.Combine(Klasor, "Kart C", "foto.jpg")
+                   Dim chattr = Sub(a As String) Diagnostics.Process.Start("chattr", a & " """ & kilitli & """").WaitForExit()
+                   chattr("+i")
                    Ui.Cevap = DialogResult.Yes
+                   Ui.Mesajlar.Clear()
+                   Try
+                       Menu(flow.Controls(17), "Sil").PerformClick()
+                   Finally
+                       chattr("-i")
+                   End Try
+                   Assert.Contains(Ui.Mesajlar, Function(m) m.StartsWith("Silinemedi"))
+                   Assert.False(IO.File.Exists(log) AndAlso IO.File.ReadAllText(log).Contains("Silme atlandi (Kart C)"))
                    Menu(flow.Controls(17), "Sil").PerformClick()
                    Ui.Cevap = DialogResult.No
+                   Assert.Contains("Silme atlandi (Kart C)", IO.File.ReadAllText(log))
                    Assert.False(IO.Directory.Exists(IO.Path.Combine(Klasor, "Kart C")))
                    Assert.Equal("", IO.File.ReadAllLines(IO.Path.Combine(Klasor, "sira.txt"))(17))
                    idx.Close()
@@ -118,33 +134,39 @@ Public Class AtlasTests
                    Dim idx As New FormIndex(ana)
                    Dim flow = CType(Ui.Uye(idx, "flow"), FlowLayoutPanel)
 
-                   ' TP Ekle: two clicks on the photo mark TP1, TP2; Kaydet writes and closes.
+                   ' TP Ekle: two clicks on the photo mark TP1 (at the top left edge), TP2; Kaydet writes and closes.
                    Acilinca(Function(f) TypeOf f Is FormKartDetay,
                             Sub(f)
                                 Dim pic = CType(Ui.Uye(f, "pic"), PictureBox)
-                                Ui.Uye(f, "pic_MouseDown", pic, New MouseEventArgs(MouseButtons.Left, 1, 100, 100, 0))
+                                Ui.Uye(f, "pic_MouseDown", pic, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
                                 Ui.Uye(f, "pic_MouseDown", pic, New MouseEventArgs(MouseButtons.Left, 1, 300, 200, 0))
                                 Ui.Uye(f, "btnKaydet_Click", Nothing, EventArgs.Empty)
                             End Sub)
                    Menu(flow.Controls(0), "TP Ekle").PerformClick()
                    Dim s = Satirlar("P")
                    Assert.Equal(2, s.Length)
-                   Assert.Matches("^TP1~~1-\d+-\d+-28-28$", s(0))
+                   Assert.Matches("^TP1~~1-0-0-28-28$", s(0))
                    Assert.Matches("^TP2~~1-\d+-\d+-28-28$", s(1))
 
-                   ' Programla: two OLC presses within the pause move on by one TP and stay there;
-                   ' closing with the title strip's close ends programming, so a later OLC stores nothing.
+                   ' Programla: two OLC presses within the pause move on by one TP and stay there
+                   ' (a negative reading is stored as it is); ending programming from the menu within
+                   ' the pause stays on that TP; closing with the title strip's close ends programming,
+                   ' so a later OLC stores nothing.
                    Dim sonIndex As Object = Nothing
                    Acilinca(Function(f) TypeOf f Is FormKartDetay,
                             Sub(f)
-                                ana.Label8.Text = "111" : Olc() : Olc()
+                                ana.Label8.Text = "-111" : Olc() : Olc()
                                 Ui.PumpUntil(Function() Ui.Uye(f, "programIndex").Equals(1), 3000)
                                 Ui.Pump(2000)
+                                Olc()
+                                Ui.Uye(f, "btnProgramlama_Click", Nothing, EventArgs.Empty)
+                                Ui.Pump(1500)
                                 sonIndex = Ui.Uye(f, "programIndex")
                                 Ui.Uye(Ui.Uye(f, "btnKapat"), "OnClick", EventArgs.Empty)
                             End Sub)
                    Menu(flow.Controls(0), "Programla").PerformClick()
                    Assert.Equal(1, CInt(sonIndex))
+                   Assert.StartsWith("TP1~-111~1-0-0-", Satirlar("P")(0))
                    s = Satirlar("P")
                    ana.Label8.Text = "999" : Olc()
                    Assert.Equal(s, Satirlar("P"))
@@ -211,6 +233,28 @@ Public Class AtlasTests
                    Assert.Equal({"TP2", "320", "400"}, grid.Rows(0).Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value)).ToArray())
                    Assert.Equal({"TP1~550~1-10-10-28-28", "TP2~333~1-100-100-28-28"}, Satirlar("O"))
                    rapor.Close()
+
+                   ' Without foto.jpg: the menu's next TP and the move after OLC work; closing right
+                   ' after the last OLC stops its pending move, so no report follows.
+                   IO.File.Delete(IO.Path.Combine(Klasor, "O", "foto.jpg"))
+                   Dim adimlar As New List(Of Object)
+                   Acilinca(Function(f) TypeOf f Is FormOlcumYap,
+                            Sub(f)
+                                Try
+                                    Ui.Uye(f, "ManuelGecis", 1)
+                                    adimlar.Add(Ui.Uye(f, "index"))
+                                    ana.Label8.Text = "333" : Olc()
+                                    Ui.PumpUntil(Function() Ui.Uye(f, "index").Equals(0), 3000)
+                                    adimlar.Add(Ui.Uye(f, "index"))
+                                    Olc()
+                                Catch ex As Exception
+                                    adimlar.Add(ex.GetBaseException().GetType().Name)
+                                End Try
+                                f.Close()
+                            End Sub)
+                   Ui.Uye(flow.Controls(0), "OnClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+                   Assert.False(Ui.PumpUntil(Function() Application.OpenForms.Cast(Of Form)().Any(Function(x) x.Text = "TEST RAPORU"), 3000))
+                   Assert.Equal(New Object() {1, 0}, adimlar.ToArray())
                    idx.Close()
                    IO.Directory.Delete(Klasor, True)
                    ana.gSoketTolerans = eski
