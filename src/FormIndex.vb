@@ -226,7 +226,11 @@ Public Class FormIndex
         End If
 
         ' Model bilgisini kaydet
-        IO.File.WriteAllText(IO.Path.Combine(kartYolu, "model.txt"), yeniModel.Trim())
+        Try
+            IO.File.WriteAllText(IO.Path.Combine(kartYolu, "model.txt"), yeniModel.Trim())
+        Catch ex As Exception
+            MsgBox("Model kaydedilemedi: " & ex.Message, MsgBoxStyle.Critical)
+        End Try
 
         ' Slot sirasi icindeki eski ad -> yeniAd guncelle
         If yeniAd <> kartAdi Then
@@ -280,8 +284,9 @@ Public Class FormIndex
             MsgBox("Bu kart icin henuz kayitli test noktasi yok. Once 'TP Ekle' ile isaretle.", MsgBoxStyle.Exclamation)
             Return
         End If
-        Dim frm As New FormOlcumYap(kartAdi, kartlarKlasoru, anaForm)
-        frm.ShowDialog()
+        Using frm As New FormOlcumYap(kartAdi, kartlarKlasoru, anaForm)
+            frm.ShowDialog()
+        End Using
     End Sub
 
     Private Function BosYuvaOlustur(numarasi As Integer, slotIndex As Integer) As KartTile
@@ -336,8 +341,9 @@ Public Class FormIndex
     End Sub
 
     Private Sub KartAc(kartAdi As String, Optional tpModuIleBasla As Boolean = False, Optional programlamaIleBasla As Boolean = False)
-        Dim frm As New FormKartDetay(kartAdi, kartlarKlasoru, anaForm, tpModuIleBasla, programlamaIleBasla)
-        frm.ShowDialog()
+        Using frm As New FormKartDetay(kartAdi, kartlarKlasoru, anaForm, tpModuIleBasla, programlamaIleBasla)
+            frm.ShowDialog()
+        End Using
         ' Reloads after the dialog closes, because it may have changed the photo, model or pins.
         KartlariYukle() ' geri donunce model/foto gorecegi icin yenile
     End Sub

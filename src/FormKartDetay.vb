@@ -541,7 +541,8 @@ Partial Public Class FormKartDetay
             Else
                 Using dPen As New Pen(Color.Red, 3)
                     If pin Is secilenPin Then
-                        e.Graphics.DrawRectangle(New Pen(Color.White, 3), ekrandakiRect)
+                        dPen.Color = Color.White
+                        e.Graphics.DrawRectangle(dPen, ekrandakiRect)
                     Else
                         e.Graphics.DrawRectangle(dPen, ekrandakiRect)
                     End If
@@ -552,8 +553,9 @@ Partial Public Class FormKartDetay
                 Dim ts As SizeF = e.Graphics.MeasureString(etiket, etiketFont)
                 e.Graphics.FillRectangle(arkapBrush, ekrandakiRect.X, ekrandakiRect.Y - ts.Height - 2, ts.Width + 6, ts.Height + 2)
             End Using
-            e.Graphics.DrawString(etiket, etiketFont, New SolidBrush(Color.Red), ekrandakiRect.X + 3, ekrandakiRect.Y - 20)
+            e.Graphics.DrawString(etiket, etiketFont, Brushes.Red, ekrandakiRect.X + 3, ekrandakiRect.Y - 20)
         Next
+        etiketFont.Dispose()
         If tpModuAktif Then
             ' The preview radius scales with zoom so it matches the size the mark will have once
             ' placed.
@@ -867,7 +869,7 @@ Partial Public Class FormKartDetay
     Private Sub btnTumPinleriSil_Click(sender As Object, e As EventArgs)
         If pinler.Count = 0 Then Return
         Dim sonuc As MsgBoxResult = MsgBox("Tum pinler/test noktalari silinsin mi? Bu islem geri alinamaz.",
-               MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.Question)
+               MsgBoxStyle.YesNo + MsgBoxStyle.Question)
         If sonuc = MsgBoxResult.Yes Then
             ' Only the in-memory list is cleared; the file changes on the next save. Resetting the
             ' counter restarts numbering at TP1.

@@ -106,6 +106,7 @@ Public Class FormKartEkle
         picOnizleme.Cursor = Cursors.Hand
         AddHandler picOnizleme.Click, AddressOf picOnizleme_Click
         AddHandler picOnizleme.Paint, AddressOf picOnizleme_Paint
+        AddHandler Me.FormClosed, Sub() If picOnizleme.Image IsNot Nothing Then picOnizleme.Image.Dispose()
         IcerikAlani.Controls.Add(picOnizleme)
 
         ' ── KAYDET butonu ──
@@ -128,11 +129,11 @@ Public Class FormKartEkle
             ' The frame is inset 6 px on every side, so 346 x 240 gives a 334 x 228 rectangle.
             e.Graphics.DrawRectangle(kenarKalemi, 6, 6, picOnizleme.Width - 12, picOnizleme.Height - 12)
         End Using
-        Using sf As New StringFormat()
+        Using sf As New StringFormat(), ipucuFirca As New SolidBrush(YaziSoluk)
             sf.Alignment = StringAlignment.Center
             sf.LineAlignment = StringAlignment.Center
             e.Graphics.DrawString("Fotograf secmek icin tikla", Tema.YaziNormal,
-                                  New SolidBrush(YaziSoluk),
+                                  ipucuFirca,
                                   New RectangleF(0, 0, picOnizleme.Width, picOnizleme.Height), sf)
         End Using
     End Sub
@@ -143,10 +144,14 @@ Public Class FormKartEkle
             dialog.Title = "Kart fotografini sec"
             ' Cancelling leaves any earlier selection and preview in place.
             If dialog.ShowDialog() <> DialogResult.OK Then Return
-            secilenFotoYolu = dialog.FileName
             Try
-                picOnizleme.Image = Tema.ResimYukle(secilenFotoYolu)
+                Dim yeniResim As Image = Tema.ResimYukle(dialog.FileName)
+                If picOnizleme.Image IsNot Nothing Then picOnizleme.Image.Dispose()
+                picOnizleme.Image = yeniResim
+                secilenFotoYolu = dialog.FileName
             Catch
+                ' A file that is no image leaves the earlier photo, if any, selected.
+                MsgBox("Fotograf acilamadi.", MsgBoxStyle.Exclamation)
             End Try
         End Using
     End Sub

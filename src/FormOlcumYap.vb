@@ -378,8 +378,11 @@ Partial Public Class FormOlcumYap
             Using ybBrush = New SolidBrush(Color.FromArgb(200, Tema.AmberSayfaZemin))
                 e.Graphics.FillRectangle(ybBrush, CSng(r.X), r.Y - ySize.Height - 4, ySize.Width + 6, ySize.Height + 4)
             End Using
-            e.Graphics.DrawString(yazi, yaziFont, New SolidBrush(Color.FromArgb(60, 140, 255)), CSng(r.X + 3), r.Y - ySize.Height - 2)
+            Using yaziFirca = New SolidBrush(Color.FromArgb(60, 140, 255))
+                e.Graphics.DrawString(yazi, yaziFont, yaziFirca, CSng(r.X + 3), r.Y - ySize.Height - 2)
+            End Using
         Next
+        yaziFont.Dispose()
 
         ' Yanip sonen ok: test tamamlandiktan sonra gosterilmez.
         If okGoster AndAlso Not testBittiMi AndAlso tpler.Count > 0 Then
@@ -488,9 +491,9 @@ Partial Public Class FormOlcumYap
         If anaForm Is Nothing OrElse anaForm.IsDisposed Then Return
 
         Dim tp = tpler(index)
-        ' The text is rewritten every 150 ms, so a result message stays visible for at most one
-        ' tick. The blink toggles every third tick, about every 450 ms.
-        lblCanliOlcum.Text = " " & tp.Ad & " | ref:" & tp.Deger & " | " & anaForm.Label8.Text & " "
+        ' The text is rewritten every 150 ms, except while the pause after OLC shows the result.
+        ' The blink toggles every third tick, about every 450 ms.
+        If gecisTimer Is Nothing OrElse Not gecisTimer.Enabled Then lblCanliOlcum.Text = " " & tp.Ad & " | ref:" & tp.Deger & " | " & anaForm.Label8.Text & " "
         okYanipSonmeSayaci += 1
         If okYanipSonmeSayaci >= 3 Then
             okYanipSonmeSayaci = 0
@@ -567,9 +570,8 @@ Partial Public Class FormOlcumYap
                 Dim ana = PinSatiriBol(satirlar(i))
                 If ana.Length < 5 Then Continue For
                 Dim anaBaslik = ana(0).Split("~"c)
-                ' The first line with the same name is rewritten, whether or not that line is
-                ' active.
-                If anaBaslik.Length < 1 OrElse anaBaslik(0) <> tp.Ad Then Continue For
+                ' The first active line with the same name is rewritten, the one Yukle read.
+                If anaBaslik.Length < 3 OrElse anaBaslik(0) <> tp.Ad OrElse anaBaslik(2) <> "1" Then Continue For
 
                 ' 3. parametre aktiflik bayragidir; varsa korunsun, yoksa "1" ver.
                 Dim aktifBayragi As String = If(anaBaslik.Length >= 3, anaBaslik(2), "1")
@@ -587,7 +589,7 @@ Partial Public Class FormOlcumYap
                 Return
             End If
             ' The file is written before the in-memory value and the upload change. If reading or
-            ' writing throws, the exception is dropped and tp.Deger keeps its old value.
+            ' writing throws, the error is shown and tp.Deger keeps its old value.
             IO.File.WriteAllLines(pinlerYolu, satirlar)
             tp.Deger = yeniDeger
 
@@ -595,7 +597,8 @@ Partial Public Class FormOlcumYap
             If anaForm IsNot Nothing AndAlso Not anaForm.IsDisposed Then
                 anaForm.UploadAtlasKarti(kartAdiAlan, String.Join(Environment.NewLine, satirlar))
             End If
-        Catch
+        Catch ex As Exception
+            MsgBox("Kaydedilemedi: " & ex.Message, MsgBoxStyle.Critical)
         End Try
 
         ' Deger degistigi icin etiketi yenileyelim.
