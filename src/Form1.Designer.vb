@@ -132,7 +132,7 @@ Partial Class Form1
         Me.Label1.Font = New System.Drawing.Font("Microsoft Sans Serif", 23.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(162, Byte))
         Me.Label1.BackColor = System.Drawing.Color.FromArgb(CType(CType(30, Byte), Integer), CType(CType(30, Byte), Integer), CType(CType(60, Byte), Integer))
         Me.Label1.ForeColor = System.Drawing.Color.White
-        Me.Label1.Location = New System.Drawing.Point(4, ProductID)
+        Me.Label1.Location = New System.Drawing.Point(4, 32)
         Me.Label1.Name = "Label1"
         Me.Label1.Size = New System.Drawing.Size(413, 60)
         Me.Label1.TabIndex = 8
@@ -296,7 +296,7 @@ Partial Class Form1
         Me.Button15.Location = New System.Drawing.Point(280, 166)
         Me.Button15.Name = "Button15"
         Me.Button15.Size = New System.Drawing.Size(137, 25)
-        Me.Button15.TabIndex = ProductID
+        Me.Button15.TabIndex = 32
         Me.Button15.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.Button15.Text = "IPH-XR"
         Me.Button15.Visible = False
@@ -878,7 +878,7 @@ Partial Class Form1
         Me.ButtonVoltKalDown.Location = New System.Drawing.Point(66, 48)
         Me.ButtonVoltKalDown.Name = "ButtonVoltKalDown"
         Me.ButtonVoltKalDown.Size = New System.Drawing.Size(60, 60)
-        Me.ButtonVoltKalDown.TabIndex = ProductID
+        Me.ButtonVoltKalDown.TabIndex = 32
         Me.ButtonVoltKalDown.Text = "-"
         Me.ButtonVoltKalDown.UseVisualStyleBackColor = False
         '
@@ -1122,7 +1122,7 @@ Partial Class Form1
         '
         'PanelAyar
         '
-        Me.PanelAyar.BackColor = System.Drawing.Color.FromArgb(BufferInSize, BufferInSize, CType(CType(30, Byte), Integer))
+        Me.PanelAyar.BackColor = System.Drawing.Color.FromArgb(CType(CType(15, Byte), Integer), CType(CType(15, Byte), Integer), CType(CType(30, Byte), Integer))
         Me.PanelAyar.BorderStyle = Windows.Forms.BorderStyle.None
         Me.PanelAyar.Controls.Add(Me.ButtonAyarB4)
         Me.PanelAyar.Controls.Add(Me.ButtonAyarB5)
@@ -1308,7 +1308,7 @@ Partial Class Form1
         Me.ButtonDiyotDown.Location = New System.Drawing.Point(66, 48)
         Me.ButtonDiyotDown.Name = "ButtonDiyotDown"
         Me.ButtonDiyotDown.Size = New System.Drawing.Size(60, 60)
-        Me.ButtonDiyotDown.TabIndex = ProductID
+        Me.ButtonDiyotDown.TabIndex = 32
         Me.ButtonDiyotDown.Text = "-"
         Me.ButtonDiyotDown.UseVisualStyleBackColor = False
         '
@@ -1392,7 +1392,7 @@ Partial Class Form1
         Me.Label4.Location = New System.Drawing.Point(354, 96)
         Me.Label4.Name = "Label4"
         Me.Label4.Size = New System.Drawing.Size(66, 66)
-        Me.Label4.TabIndex = BufferOutSize
+        Me.Label4.TabIndex = 14
         Me.Label4.Text = "M"
         '
         'Label5

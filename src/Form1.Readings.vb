@@ -62,7 +62,7 @@ Partial Public Class Form1
                     asciiValue = BufferIn(i)
                     ' Bytes outside the range are dropped, not replaced, so gReceivedSN can be
                     ' shorter than five characters.
-                    If asciiValue >= ProductID And asciiValue <= 126 Then
+                    If asciiValue >= 32 And asciiValue <= 126 Then
                         strReceivedSN += Chr(asciiValue)
                     End If
                 Next
@@ -316,10 +316,10 @@ Partial Public Class Form1
                 Label7.Visible = False
                 Label1.Visible = False
                 Label8.Visible = True
-                Label8.Location = New Point(4, ProductID)
+                Label8.Location = New Point(4, 32)
                 Label6.Font = fontMed
                 Label6.Location = New Point(4, 84)
-                Label6.Size = New Size(400, ProductID)
+                Label6.Size = New Size(400, 32)
                 If Chr(BufferIn(5)) = "V" Or Chr(BufferIn(5)) = "W" Then
                     Dim strDisplayData2 As String = Chr(BufferIn(6)) & Chr(BufferIn(7)) & Chr(BufferIn(8)) & Chr(BufferIn(9)) & Chr(BufferIn(10)) & Chr(BufferIn(11)) & Chr(BufferIn(12)) & Chr(BufferIn(13))
                     Dim dbClearShortVoltage As Double = Val(strDisplayData2)
@@ -467,7 +467,7 @@ Partial Public Class Form1
                     Dim strDisplayData As String = Chr(BufferIn(6)) & Chr(BufferIn(7)) & Chr(BufferIn(8)) & Chr(BufferIn(9)) & Chr(BufferIn(10)) & Chr(BufferIn(11)) & Chr(BufferIn(12)) & Chr(BufferIn(13))
                     ' The bar level comes from a raw byte, not from the text. It is ignored when
                     ' the text says CAL or OPEN.
-                    Dim nRawVal As Integer = BufferIn(BufferOutSize)
+                    Dim nRawVal As Integer = BufferIn(14)
                     If strDisplayData.Contains("CAL") Then
                         Dim strC As String = IIf(gLang, "KALİBRE", "CALIBRATE")
                         If Label8.Text <> strC Then Label8.Text = strC

@@ -193,7 +193,7 @@ Partial Public Class Form1
             Try
                 proc.WaitForInputIdle(3000)
                 If proc.MainWindowHandle <> IntPtr.Zero Then
-                    ShowWindow(proc.MainWindowHandle, 9) ' SW_RESTORE
+                    ShowWindow(proc.MainWindowHandle, SW_RESTORE)
                     SetForegroundWindow(proc.MainWindowHandle)
                 End If
             Catch

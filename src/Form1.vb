@@ -122,7 +122,7 @@ Partial Public Class Form1
     ''' In VB the number in parentheses is the upper bound, so BufferIn holds 16 bytes (0 to 15),
     ''' one more than BufferInSize. BufferOut holds 15 bytes (0 to 14).
     ''' </summary>
-    Dim BufferIn(15) As Byte
+    Dim BufferIn(BufferInSize) As Byte
     Dim BufferOut(BufferOutSize) As Byte
     ''' <summary>
     ''' ShowWindow command that restores a minimized window to its previous size and position.
@@ -168,7 +168,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Sized like BufferIn: 16 chars, indexes 0 to 15.
     ''' </summary>
-    Dim indata(15) As Char
+    Dim indata(BufferInSize) As Char
 
     Dim DataProgress As Boolean
 
