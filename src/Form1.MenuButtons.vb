@@ -128,7 +128,7 @@ Partial Public Class Form1
 
             Dim frm As New FormIndex(Me)
             ' FormClosed olayını bağla
-            AddHandler frm.FormClosed, AddressOf bn
+            AddHandler frm.FormClosed, AddressOf FormIndex_FormClosed
             frm.Show()
             Me.Hide()
 
@@ -141,7 +141,7 @@ Partial Public Class Form1
     End Sub
 
     ' FormIndex kapaninca ana pencereyi tekrar goster
-    Private Sub bn(sender As Object, e As FormClosedEventArgs)
+    Private Sub FormIndex_FormClosed(sender As Object, e As FormClosedEventArgs)
         Me.Show()
     End Sub
 

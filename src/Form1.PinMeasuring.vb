@@ -59,7 +59,7 @@ Partial Public Class Form1
         Dim beklenenStr As String = pin(1).Trim().ToUpper()
         ' All-zero strings of one to four digits join the GND branch below, not the OPEN branch,
         ' so such a pin passes only on a zero reading.
-        Dim beklenenOpen As Boolean = (beklenenStr = "0" OrElse beklenenStr = "00" OrElse beklenenStr = "000" OrElse beklenenStr = "0000")
+        Dim beklenenSifir As Boolean = (beklenenStr = "0" OrElse beklenenStr = "00" OrElse beklenenStr = "000" OrElse beklenenStr = "0000")
 
         If gKendiMenum AndAlso gKendiMenumTxtPath <> "" AndAlso gKaydetModu Then
             Dim olculenFixed As String = olculenText
@@ -127,7 +127,7 @@ Partial Public Class Form1
 
         ' Text that Val reads as 0 but is no OPEN, OL, GND or all-zero marker ignores the press,
         ' and the index stays on this pin.
-        If beklenenVal = 0 AndAlso beklenenStr <> "OPEN" AndAlso beklenenStr <> "OL" AndAlso beklenenStr <> "GND" AndAlso Not beklenenOpen Then Exit Sub
+        If beklenenVal = 0 AndAlso beklenenStr <> "OPEN" AndAlso beklenenStr <> "OL" AndAlso beklenenStr <> "GND" AndAlso Not beklenenSifir Then Exit Sub
 
         ' Recording without the menu file path only advances. It has no check, no record and no
         ' report, and on the last pin it stops without finishing.
@@ -143,14 +143,14 @@ Partial Public Class Form1
                 t.Start()
             End If
         Else
-            Dim beklenenOpenGnd As Boolean = (beklenenStr = "OPEN" OrElse beklenenStr = "OL")
-            Dim beklenenGnd2 As Boolean = (beklenenStr = "GND" OrElse beklenenOpen)
+            Dim beklenenOpen As Boolean = (beklenenStr = "OPEN" OrElse beklenenStr = "OL")
+            Dim beklenenGnd As Boolean = (beklenenStr = "GND" OrElse beklenenSifir)
             ' A reading counts as open when it shows OPEN, with or without a dot, or a number of
             ' 1400 or more.
             Dim olculenOpen As Boolean = (olculenText = "OPEN" OrElse olculenText = "OPEN." OrElse (olculenText <> "" AndAlso Val(olculenText) >= 1400))
             ' Only exact zero strings count as ground, so a form such as "0.0" fails a GND pin.
             Dim olculenGnd As Boolean = (olculenText = "0000" OrElse olculenText = "000" OrElse olculenText = "00" OrElse olculenText = "0")
-            If beklenenOpenGnd Then
+            If beklenenOpen Then
                 If olculenOpen Then
                     SetOlcResult(True)
                     If gSound Then SafePlay(Application.StartupPath & "\mp3\" & IIf(gLang, "dogru", "endogru") & ".wav")
@@ -162,7 +162,7 @@ Partial Public Class Form1
                     gHataliPinler.Add({pin(0), beklenenStr, olculenText})
                     OlcSonrakiPin()
                 End If
-            ElseIf beklenenGnd2 Then
+            ElseIf beklenenGnd Then
                 If olculenGnd Then
                     SetOlcResult(True)
                     If gSound Then SafePlay(Application.StartupPath & "\mp3\" & IIf(gLang, "dogru", "endogru") & ".wav")
@@ -221,7 +221,7 @@ Partial Public Class Form1
             Dim bitirTimer As New Timer
             bitirTimer.Interval = 1500
             AddHandler bitirTimer.Tick, Sub(s As Object, ev As EventArgs)
-                                            bitirTimer.Stop() : bitirTimer.Dispose() : GosteRapor()
+                                            bitirTimer.Stop() : bitirTimer.Dispose() : GosterRapor()
                                         End Sub
             bitirTimer.Start()
         End If
@@ -246,7 +246,7 @@ Partial Public Class Form1
         Return digits
     End Function
 
-    Private Sub GosteRapor()
+    Private Sub GosterRapor()
         gTestBitti = True
         Dim raporForm As New Form
         raporForm.Text = gTestSoketAdi & " - TEST RAPORU"

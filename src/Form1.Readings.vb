@@ -321,14 +321,14 @@ Partial Public Class Form1
                 Label6.Location = New Point(4, 84)
                 Label6.Size = New Size(400, 32)
                 If Chr(BufferIn(5)) = "V" Or Chr(BufferIn(5)) = "W" Then
-                    Dim strDisplayData2 As String = Chr(BufferIn(6)) & Chr(BufferIn(7)) & Chr(BufferIn(8)) & Chr(BufferIn(9)) & Chr(BufferIn(10)) & Chr(BufferIn(11)) & Chr(BufferIn(12)) & Chr(BufferIn(13))
-                    Dim dbClearShortVoltage As Double = Val(strDisplayData2)
-                    Dim SignicV As String = ""
-                    If Chr(BufferIn(5)) = "W" Then SignicV = "-"
+                    Dim strDisplayData As String = Chr(BufferIn(6)) & Chr(BufferIn(7)) & Chr(BufferIn(8)) & Chr(BufferIn(9)) & Chr(BufferIn(10)) & Chr(BufferIn(11)) & Chr(BufferIn(12)) & Chr(BufferIn(13))
+                    Dim dbClearShortVoltage As Double = Val(strDisplayData)
+                    Dim voltIsareti As String = ""
+                    If Chr(BufferIn(5)) = "W" Then voltIsareti = "-"
                     ' Format uses the current culture's decimal separator, so a comma is turned
                     ' into a dot. For example, "1,25" becomes "1.25". The sign comes only from the
                     ' W flag, never from the parsed value.
-                    Label8.Text = SignicV & Replace(Format(Math.Abs(dbClearShortVoltage), "0.00"), ",", ".") & " V"
+                    Label8.Text = voltIsareti & Replace(Format(Math.Abs(dbClearShortVoltage), "0.00"), ",", ".") & " V"
                 End If
                 If Chr(BufferIn(5)) = "A" Then
                     Dim StrClearShortCurrent As String = ""
@@ -367,22 +367,22 @@ Partial Public Class Form1
                     Label6.Size = New Size(400, 46)
                 End If
 
-                Dim strDisplayData2 As String = Chr(BufferIn(6)) & Chr(BufferIn(7)) & Chr(BufferIn(8)) & Chr(BufferIn(9)) & Chr(BufferIn(10)) & Chr(BufferIn(11)) & Chr(BufferIn(12)) & Chr(BufferIn(13))
+                Dim strDisplayData As String = Chr(BufferIn(6)) & Chr(BufferIn(7)) & Chr(BufferIn(8)) & Chr(BufferIn(9)) & Chr(BufferIn(10)) & Chr(BufferIn(11)) & Chr(BufferIn(12)) & Chr(BufferIn(13))
                 ' Zero padding bytes become spaces and are trimmed before parsing.
-                Dim strDisplayData2_Final As String = strDisplayData2.Replace(Chr(0), " ").Trim
+                Dim strDisplayDataTrimmed As String = strDisplayData.Replace(Chr(0), " ").Trim
 
                 'MİLİVOLT
                 If Chr(BufferIn(5)) = "m" Or Chr(BufferIn(5)) = "n" Then
                     ' Millivolts are rounded to a whole number, e.g. 12.6 shows as "13".
-                    Label8.Text = Replace(Format(Val(strDisplayData2_Final), "0"), ",", ".")
+                    Label8.Text = Replace(Format(Val(strDisplayDataTrimmed), "0"), ",", ".")
                     Label6.Text = "mV"
                 End If
 
                 'VOLT
                 If Chr(BufferIn(5)) = "V" Or Chr(BufferIn(5)) = "W" Then
-                    Dim SignicV As String = ""
-                    If Chr(BufferIn(5)) = "W" Then SignicV = "-"
-                    Label8.Text = SignicV & Replace(Format(Math.Abs(Val(strDisplayData2_Final)), "0.00"), ",", ".")
+                    Dim voltIsareti As String = ""
+                    If Chr(BufferIn(5)) = "W" Then voltIsareti = "-"
+                    Label8.Text = voltIsareti & Replace(Format(Math.Abs(Val(strDisplayDataTrimmed)), "0.00"), ",", ".")
                     Label6.Text = "V"
                 End If
 
@@ -412,22 +412,22 @@ Partial Public Class Form1
                     Label6.Size = New Size(400, 46)
                 End If
 
-                Dim strDisplayData2 As String = Chr(BufferIn(6)) & Chr(BufferIn(7)) & Chr(BufferIn(8)) & Chr(BufferIn(9)) & Chr(BufferIn(10)) & Chr(BufferIn(11)) & Chr(BufferIn(12)) & Chr(BufferIn(13))
+                Dim strDisplayData As String = Chr(BufferIn(6)) & Chr(BufferIn(7)) & Chr(BufferIn(8)) & Chr(BufferIn(9)) & Chr(BufferIn(10)) & Chr(BufferIn(11)) & Chr(BufferIn(12)) & Chr(BufferIn(13))
                 ' A reading of 1500 or more, or the literal "9999", shows OPEN. Otherwise the Long
                 ' conversion drops the fraction, and zero is shown as "0000" rather than "0".
-                If Val(strDisplayData2) >= 1500 Or strDisplayData2.Trim = "9999" Then
-                    strDisplayData2 = "OPEN"
+                If Val(strDisplayData) >= 1500 Or strDisplayData.Trim = "9999" Then
+                    strDisplayData = "OPEN"
                 Else
-                    Dim myValue2 As Long = Val(strDisplayData2)
+                    Dim myValue2 As Long = Val(strDisplayData)
                     If myValue2 = 0 Then
-                        strDisplayData2 = "0000"
+                        strDisplayData = "0000"
                     Else
-                        strDisplayData2 = myValue2
+                        strDisplayData = myValue2
                     End If
                 End If
                 ' The unit label is set only together with a changed reading.
-                If Label8.Text <> strDisplayData2 Then
-                    Label8.Text = strDisplayData2
+                If Label8.Text <> strDisplayData Then
+                    Label8.Text = strDisplayData
                     Label6.Text = "mV"
                 End If
             End If

@@ -329,9 +329,9 @@ Partial Public Class Form1
 
         Try
             System.Threading.Tasks.Task.Run(Sub()
-                Dim vri = KucultVeSikistir(fotoYolu)
+                Dim veri = KucultVeSikistir(fotoYolu)
                 Dim uploadUrl As String = "https://server.example/VOBOX2/upload_atlas_foto.php"
-                HttpUploadDosyaBinary(uploadUrl, serial, "Atlas/" & SunucuIcinGuvenliAd(kartAdi) & "/KartFoto.jpg", vri, "KartFoto.jpg")
+                HttpUploadDosyaBinary(uploadUrl, serial, "Atlas/" & SunucuIcinGuvenliAd(kartAdi) & "/KartFoto.jpg", veri, "KartFoto.jpg")
             End Sub)
         Catch
         End Try

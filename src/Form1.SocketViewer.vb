@@ -106,11 +106,11 @@ Partial Public Class Form1
         If e.Index < 0 Then Exit Sub
         e.DrawBackground()
         Dim txt As String = gSecList.Items(e.Index).ToString()
-        Dim progli As Boolean = False
-        ' An item missing from the map leaves progli False, so it is drawn in the unprogrammed
+        Dim programli As Boolean = False
+        ' An item missing from the map leaves programli False, so it is drawn in the unprogrammed
         ' colour.
-        gSecItemProgramli.TryGetValue(txt, progli)
-        Dim renk As Color = If(progli, renkSoketProgramli, renkSoketProgramsiz)
+        gSecItemProgramli.TryGetValue(txt, programli)
+        Dim renk As Color = If(programli, renkSoketProgramli, renkSoketProgramsiz)
         Dim sf As New StringFormat()
         sf.LineAlignment = StringAlignment.Center
         sf.Alignment = StringAlignment.Near
@@ -320,13 +320,13 @@ Partial Public Class Form1
                 Dim firstDash As Integer = ln.IndexOf("-")
                 Dim secondDash As Integer = ln.IndexOf("-", firstDash + 1)
                 If firstDash < 0 OrElse secondDash < 0 Then Continue For
-                Dim pinChar As String = ln.Substring(0, firstDash)
+                Dim pinAdi As String = ln.Substring(0, firstDash)
                 ' An empty colour (as in "5--x") marks a reference pin. Pin "0" with an empty
                 ' colour marks the board-position step. Pin and colour are not trimmed, only the
                 ' text is.
                 Dim stColor As String = ln.Substring(firstDash + 1, secondDash - firstDash - 1)
                 Dim pText As String = ln.Substring(secondDash + 1).Trim()
-                pinList.Add({pinChar, stColor, pText})
+                pinList.Add({pinAdi, stColor, pText})
             Next
         Catch ex As Exception
             ' Pins added before the error stay in pinList, and ImgLoad still runs after this.
@@ -373,28 +373,28 @@ Partial Public Class Form1
                 ' Reference pins (empty colour) and pin "0" play no sound.
                 If stColor <> "" AndAlso entry(0) <> "0" Then
 
-                    Dim targetWav As String = ""
+                    Dim harfWav As String = ""
 
                     Dim wav As String = ""
 
-                    Dim PinChar As String = entry(0).Trim()
+                    Dim pinAdi As String = entry(0).Trim()
 
                     Dim Harf As String = ""
 
-                    Dim Num As String = PinChar
+                    Dim Sayi As String = pinAdi
 
-                    ' A leading letter is split off. "A12" gives Harf "A" and Num "12".
-                    If PinChar.Length > 0 AndAlso Not Char.IsDigit(PinChar(0)) Then
+                    ' A leading letter is split off. "A12" gives Harf "A" and Sayi "12".
+                    If pinAdi.Length > 0 AndAlso Not Char.IsDigit(pinAdi(0)) Then
 
-                        Harf = PinChar.Substring(0, 1).ToUpper()
+                        Harf = pinAdi.Substring(0, 1).ToUpper()
 
-                        Num = PinChar.Substring(1)
+                        Sayi = pinAdi.Substring(1)
 
                     End If
 
                     ' Val reads the leading number and gives 0 when there is none, so a bad pin
                     ' number plays clip 0000 (or 2000).
-                    Dim pinNo As Integer = Val(Num)
+                    Dim pinNo As Integer = Val(Sayi)
 
                     ' English clips are numbered 2000 higher. Pin 12 plays "2012.wav" in English
                     ' and "0012.wav" in Turkish.
@@ -425,9 +425,9 @@ Partial Public Class Form1
 
                     If Harf <> "" Then
 
-                        targetWav = Application.StartupPath & "\mp3\" & Harf & ".wav"
+                        harfWav = Application.StartupPath & "\mp3\" & Harf & ".wav"
 
-                        SafePlay(targetWav)
+                        SafePlay(harfWav)
 
                         Dim t As New Timer()
 

@@ -131,8 +131,8 @@ Partial Public Class Form1
                     Dim voltNormalized As Long = Math.Round(Math.Abs(Val(Label8.Text)) * 100)
                     If Not gLang Then voltNormalized += 10000
 
-                    Dim haneNumarasi As String = Application.StartupPath + "\mp3\" + Trim(Str(voltNormalized + 4000)) + ".wav"
-                    If gSound Then My.Computer.Audio.Play(haneNumarasi, AudioPlayMode.WaitToComplete)
+                    Dim degerSndFile As String = Application.StartupPath + "\mp3\" + Trim(Str(voltNormalized + 4000)) + ".wav"
+                    If gSound Then My.Computer.Audio.Play(degerSndFile, AudioPlayMode.WaitToComplete)
                     Dim voltTxt As String = IIf(gLang, "volt", "EnVolt")
                     Dim voltSndFile As String = Application.StartupPath + "\mp3\" + voltTxt + ".wav"
                     If gSound Then My.Computer.Audio.Play(voltSndFile, AudioPlayMode.WaitToComplete)
@@ -324,23 +324,23 @@ Partial Public Class Form1
         On Error Resume Next
         If Not gSound Then Exit Sub
 
-        Dim snd0 As Integer = pinNo
-        If Not gLang Then snd0 += 2000  'ENG mode ise +2000
+        Dim sesNo As Integer = pinNo
+        If Not gLang Then sesNo += 2000  'ENG mode ise +2000
 
         ' 4 haneli yap
-        Dim zeros As String = ""
-        If snd0 < 10 Then
-            zeros = "000" & snd0.ToString()
-        ElseIf snd0 < 100 Then
-            zeros = "00" & snd0.ToString()
-        ElseIf snd0 < 1000 Then
-            zeros = "0" & snd0.ToString()
+        Dim sesDosyaAdi As String = ""
+        If sesNo < 10 Then
+            sesDosyaAdi = "000" & sesNo.ToString()
+        ElseIf sesNo < 100 Then
+            sesDosyaAdi = "00" & sesNo.ToString()
+        ElseIf sesNo < 1000 Then
+            sesDosyaAdi = "0" & sesNo.ToString()
         Else
-            zeros = snd0.ToString()
+            sesDosyaAdi = sesNo.ToString()
         End If
 
         ' Sesi çal
-        SafePlayPublic(zeros)
+        SafePlayPublic(sesDosyaAdi)
     End Sub
 
     ''' <summary>
@@ -363,25 +363,25 @@ Partial Public Class Form1
         End If
 
         ' Diyot değeri okunduysa (1550 gibi) seslendir
-        Dim snd0 As Long = CLng(Val(okunanDeger))
+        Dim sesNo As Long = CLng(Val(okunanDeger))
 
         ' ENG mode ise +2000
-        If Not gLang Then snd0 = snd0 + 2000
+        If Not gLang Then sesNo = sesNo + 2000
 
         ' 4 haneli yap
-        Dim zeros As String = ""
-        If snd0 < 10 Then
-            zeros = "000" & Trim(Str(snd0))
-        ElseIf snd0 < 100 Then
-            zeros = "00" & Trim(Str(snd0))
-        ElseIf snd0 < 1000 Then
-            zeros = "0" & Trim(Str(snd0))
+        Dim sesDosyaAdi As String = ""
+        If sesNo < 10 Then
+            sesDosyaAdi = "000" & Trim(Str(sesNo))
+        ElseIf sesNo < 100 Then
+            sesDosyaAdi = "00" & Trim(Str(sesNo))
+        ElseIf sesNo < 1000 Then
+            sesDosyaAdi = "0" & Trim(Str(sesNo))
         Else
-            zeros = Trim(Str(snd0))
+            sesDosyaAdi = Trim(Str(sesNo))
         End If
 
         ' Sesi çal
-        SafePlayPublic(zeros)
+        SafePlayPublic(sesDosyaAdi)
     End Sub
 
     Public Sub SeslendirSonucVOBOX(ByVal uygunMu As Boolean)

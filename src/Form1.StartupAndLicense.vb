@@ -24,29 +24,29 @@ Partial Public Class Form1
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
 
         ' --- Okunan Ayarlar (Registry) ---
-        Dim regValue As String
-        regValue = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VoBox", "Dil", "TR")
+        Dim dilValue As String
+        dilValue = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VoBox", "Dil", "TR")
         Dim kendiMenumValue As String
         kendiMenumValue = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VoBox", "KendiMenum", "0")
         gKendiMenum = True
         gSerialOK = False
         gSocketOK = False
 
-        If regValue <> "" Then gLang = (regValue = "TR")
+        If dilValue <> "" Then gLang = (dilValue = "TR")
 
-        Dim regValue2 As String
-        regValue2 = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VoBox", "OkumaModu", "1")
-        If regValue2 <> "" Then gSurekliOku = (regValue2 = "1")
+        Dim okumaModuValue As String
+        okumaModuValue = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VoBox", "OkumaModu", "1")
+        If okumaModuValue <> "" Then gSurekliOku = (okumaModuValue = "1")
 
-        Dim regValue3 As String
-        regValue3 = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VoBox", "Ses", "1")
-        If regValue3 <> "" Then gSound = (regValue3 = "1")
+        Dim sesValue As String
+        sesValue = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VoBox", "Ses", "1")
+        If sesValue <> "" Then gSound = (sesValue = "1")
 
-        Dim regValue4 As String
-        regValue4 = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VoBox", "SoketTolerans", "5")
+        Dim toleransValue As String
+        toleransValue = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\VoBox", "SoketTolerans", "5")
 
-        If regValue4 <> "" Then
-            Dim soketToleransValue As Integer = Val(regValue4)
+        If toleransValue <> "" Then
+            Dim soketToleransValue As Integer = Val(toleransValue)
             If soketToleransValue >= 5 And soketToleransValue <= 25 Then gSoketTolerans = soketToleransValue
         End If
 
@@ -164,35 +164,35 @@ Partial Public Class Form1
         gBtnBos.BringToFront()
 
         ' ── Ana menü butonlarını konumlandır ─────────────────────────────────────
-        Dim gMenuButonlari As Button() = {Button1, Button3, Button11, gBtnST, Button4, Button2, gBtnBos, Button12}
+        Dim menuButonlari As Button() = {Button1, Button3, Button11, gBtnST, Button4, Button2, gBtnBos, Button12}
 
-        Dim gMenuSolX As Integer = Button1.Left
-        Dim gMenuSagX As Integer = ClientSize.Width - gMenuSolX
-        Dim gMenuUstY As Integer = Button1.Top
-        Dim gMenuGenisligi As Integer = gMenuSagX - gMenuSolX
-        Dim gButonArasi As Integer = 0
-        Dim gMenuButonGenisligi As Integer = (gMenuGenisligi - gButonArasi) \ 2
-        Dim gMenuButonYuksekligi As Integer = 42
-        Dim gMenuSatirArasi As Integer = gButonArasi
+        Dim menuSolX As Integer = Button1.Left
+        Dim menuSagX As Integer = ClientSize.Width - menuSolX
+        Dim menuUstY As Integer = Button1.Top
+        Dim menuGenisligi As Integer = menuSagX - menuSolX
+        Dim butonArasi As Integer = 0
+        Dim menuButonGenisligi As Integer = (menuGenisligi - butonArasi) \ 2
+        Dim menuButonYuksekligi As Integer = 42
+        Dim menuSatirArasi As Integer = butonArasi
 
         Dim menuFont As Font = New Font(Button1.Font.FontFamily, 10, FontStyle.Bold)
 
-        gAnaMenuButonlari = gMenuButonlari
+        gAnaMenuButonlari = menuButonlari
 
-        For i As Integer = 0 To gMenuButonlari.Length - 1
-            Dim btn As Button = gMenuButonlari(i)
-            Dim sutun As Integer = i \ 2
-            Dim satir As Integer = i Mod 2
+        For i As Integer = 0 To menuButonlari.Length - 1
+            Dim btn As Button = menuButonlari(i)
+            Dim satir As Integer = i \ 2
+            Dim sutun As Integer = i Mod 2
             btn.AutoSize = False
-            btn.Location = New Point(gMenuSolX + satir * (gMenuButonGenisligi + gButonArasi),
-                                     gMenuUstY + sutun * (gMenuButonYuksekligi + gMenuSatirArasi))
-            btn.Size = New Size(gMenuButonGenisligi, gMenuButonYuksekligi)
+            btn.Location = New Point(menuSolX + sutun * (menuButonGenisligi + butonArasi),
+                                     menuUstY + satir * (menuButonYuksekligi + menuSatirArasi))
+            btn.Size = New Size(menuButonGenisligi, menuButonYuksekligi)
             btn.Font = menuFont
             Tema.AmberButonKur(btn, 12, Nothing)
             btn.Visible = True
         Next
 
-        For Each btn As Button In gMenuButonlari
+        For Each btn As Button In menuButonlari
             btn.BackColor = Tema.AmberPasifZemin
             btn.ForeColor = Tema.AmberPasifYazi
         Next
@@ -205,7 +205,7 @@ Partial Public Class Form1
         gLcdPanel = New Panel()
         With gLcdPanel
             .Location = New Point(2, 2)
-            .Size = New Size(416, gMenuUstY + 4)
+            .Size = New Size(416, menuUstY + 4)
             .BackColor = Tema.AmberEkranZemin
             Me.Controls.Add(gLcdPanel)
             .SendToBack()
@@ -244,20 +244,20 @@ Partial Public Class Form1
         Tema.AmberButonKur(Button12, 12, Tema.IkonDisli(Tema.AmberPasifYazi, 20))
 
         ' ── Kompakt/Genişletilmiş yükseklik ve büyüme ────────────────────────────
-        Dim gKompaktBottom As Integer = (gMenuUstY + 4 * gMenuButonYuksekligi + 3 * gMenuSatirArasi + gButonArasi)
+        Dim kompaktBottom As Integer = (menuUstY + 4 * menuButonYuksekligi + 3 * menuSatirArasi + butonArasi)
         Dim digerlerininOrtakUst As Integer = Button13.Top
-        Dim gSMBKayma As Integer = gKompaktBottom - digerlerininOrtakUst
+        Dim smbKayma As Integer = kompaktBottom - digerlerininOrtakUst
 
 
         Dim enAltNokta As Integer = 0
         For Each ctrl As Control In Me.Controls
             If TypeOf ctrl Is Button AndAlso ctrl.Top >= digerlerininOrtakUst - 2 Then
                 If Not gAnaMenuButonlari.Contains(CType(ctrl, Button)) Then
-                    ctrl.Top += gSMBKayma
-                    CType(ctrl, Button).AutoSize = False
+                    ctrl.Top += smbKayma
+                    ctrl.AutoSize = False
                     ctrl.Size = Button13.Size
-                    CType(ctrl, Button).BackColor = Tema.AmberPasifZemin
-                    CType(ctrl, Button).ForeColor = Tema.AmberPasifYazi
+                    ctrl.BackColor = Tema.AmberPasifZemin
+                    ctrl.ForeColor = Tema.AmberPasifYazi
                     Tema.AmberButonKur(CType(ctrl, Button), 8, Nothing)
                     If ctrl.Bottom > enAltNokta Then
                         enAltNokta = ctrl.Bottom
@@ -268,8 +268,8 @@ Partial Public Class Form1
 
 
         gSMB = True
-        gKompaktYukseklik = gKompaktBottom
-        gGenisYukseklik = enAltNokta + gButonArasi + 4
+        gKompaktYukseklik = kompaktBottom
+        gGenisYukseklik = enAltNokta + butonArasi + 4
 
         gSTOrijinalKonum = gBtnST.Location
         gSTOrijinalBoyut = gBtnST.Size
@@ -307,13 +307,13 @@ Partial Public Class Form1
             Try
                 Dim remoteVer As String = UzakSurumOku()
                 If remoteVer <> Application.ProductVersion Then
-                    Dim ur As DialogResult
+                    Dim cevap As DialogResult
                     If gLang Then
-                        ur = MsgBox("Yeni VOBOX sürümü (" & remoteVer & ") mevcut. Basın «Evet» indirilsin mi?", MsgBoxStyle.YesNo, "Sürüm Güncelleme")
+                        cevap = MsgBox("Yeni VOBOX sürümü (" & remoteVer & ") mevcut. Basın «Evet» indirilsin mi?", MsgBoxStyle.YesNo, "Sürüm Güncelleme")
                     Else
-                        ur = MsgBox("New VOBOX version (" & remoteVer & ") available. Click «Yes» to download.", MsgBoxStyle.YesNo, "Software Update")
+                        cevap = MsgBox("New VOBOX version (" & remoteVer & ") available. Click «Yes» to download.", MsgBoxStyle.YesNo, "Software Update")
                     End If
-                    If ur = DialogResult.Yes Then Ctx.Post(Sub() Process.Start("https://updates.example/download/VoboxKurulum.msi"), Nothing)
+                    If cevap = DialogResult.Yes Then Ctx.Post(Sub() Process.Start("https://updates.example/download/VoboxKurulum.msi"), Nothing)
                 End If
             Catch
             End Try
@@ -528,9 +528,9 @@ Partial Public Class Form1
         Dim rect As Rectangle = Me.ClientRectangle
         rect.Inflate(-1, -1)
         If imgViewerPb IsNot Nothing Then
-            e.Graphics.DrawLine(penDarkRed, rect.Left, 471, rect.Left, rect.Bottom)  ' Sol kenar
-            e.Graphics.DrawLine(penDarkRed, rect.Right, 471, rect.Right, rect.Bottom)  ' Sağ kenar
-            e.Graphics.DrawLine(penDarkRed, rect.Left, 471, rect.Right, 471)
+            e.Graphics.DrawLine(penCerceve, rect.Left, 471, rect.Left, rect.Bottom)  ' Sol kenar
+            e.Graphics.DrawLine(penCerceve, rect.Right, 471, rect.Right, rect.Bottom)  ' Sağ kenar
+            e.Graphics.DrawLine(penCerceve, rect.Left, 471, rect.Right, 471)
         End If
     End Sub
 

@@ -10,12 +10,12 @@ Partial Public Class Form1
 
             ''' <summary>
             ''' One-shot tick. The timer is stopped and disposed before the report is shown, so
-            ''' GosteRapor runs once per timer.
+            ''' GosterRapor runs once per timer.
             ''' </summary>
             Public Sub OnReportTimerTick(ts As Object, te As EventArgs)
                 ReportTimer.Stop()
                 ReportTimer.Dispose()
-                Scope.MainForm.GosteRapor()
+                Scope.MainForm.GosterRapor()
             End Sub
         End Class
     End Class
@@ -111,7 +111,7 @@ Partial Public Class Form1
             Public Sub OnReportTimerTick(ts As Object, te As EventArgs)
                 ReportTimer.Stop()
                 ReportTimer.Dispose()
-                Scope.MainForm.GosteRapor()
+                Scope.MainForm.GosterRapor()
             End Sub
         End Class
     End Class
@@ -152,7 +152,7 @@ Partial Public Class Form1
             Public Sub OnReportTimerTick(ts As Object, te As EventArgs)
                 ReportTimer.Stop()
                 ReportTimer.Dispose()
-                Scope.MainForm.GosteRapor()
+                Scope.MainForm.GosterRapor()
             End Sub
         End Class
     End Class
@@ -193,7 +193,7 @@ Partial Public Class Form1
             Public Sub OnReportTimerTick(ts As Object, te As EventArgs)
                 ReportTimer.Stop()
                 ReportTimer.Dispose()
-                Scope.MainForm.GosteRapor()
+                Scope.MainForm.GosterRapor()
             End Sub
         End Class
     End Class
@@ -234,7 +234,7 @@ Partial Public Class Form1
             Public Sub OnReportTimerTick(ts As Object, te As EventArgs)
                 ReportTimer.Stop()
                 ReportTimer.Dispose()
-                Scope.MainForm.GosteRapor()
+                Scope.MainForm.GosterRapor()
             End Sub
         End Class
     End Class
@@ -275,7 +275,7 @@ Partial Public Class Form1
             Public Sub OnReportTimerTick(ts As Object, te As EventArgs)
                 ReportTimer.Stop()
                 ReportTimer.Dispose()
-                Scope.MainForm.GosteRapor()
+                Scope.MainForm.GosterRapor()
             End Sub
         End Class
     End Class
@@ -316,7 +316,7 @@ Partial Public Class Form1
             Public Sub OnReportTimerTick(ts As Object, te As EventArgs)
                 ReportTimer.Stop()
                 ReportTimer.Dispose()
-                Scope.MainForm.GosteRapor()
+                Scope.MainForm.GosterRapor()
             End Sub
         End Class
     End Class

@@ -254,7 +254,7 @@ Partial Public Class Form1
     Private lastClickTime As DateTime = DateTime.MinValue
 
     ' Çerçeveler için kalemler
-    Private penDarkRed As New Pen(Tema.CerceveTuruncu, 2)
+    Private penCerceve As New Pen(Tema.CerceveTuruncu, 2)
     Private penAqua As New Pen(Color.Aqua, 2)
 
     ' ===== YENİ TASARIM MENÜ: SEÇ =====
