@@ -21,14 +21,14 @@ Public Class Form3
     ' ================================================================
     Private panelMain, panelDil, panelOkuma, panelVoltKal, panelDiyotKal, panelCicKal, panelSoketTol As New System.Windows.Forms.Panel
     Private lblBaslik As New System.Windows.Forms.Label
-    Private btnDil, btnOkuma, btnVoltKal, btnDiyotKal, btnBos, btnGuncelle, btnSesIndir As New System.Windows.Forms.Button
+    Private btnDil, btnOkuma, btnVoltKal, btnDiyotKal, btnSoketTol, btnGuncelle, btnSesIndir As New System.Windows.Forms.Button
     Private pbGuncelle, pbSesIndir As New System.Windows.Forms.ProgressBar
     Private WithEvents wcGuncelle As New System.Net.WebClient
     Private WithEvents wcSesIndir As New System.Net.WebClient
     Private tmpSetupYolu As String = ""
     Private tmpMp3Yolu As String = ""
     Private btnKendiMenum, btnProgramla, btnYedekGeriYukle As New System.Windows.Forms.Button
-    Private btnCicKal As New System.Windows.Forms.Button
+    Private btnKilavuzlar As New System.Windows.Forms.Button
     Private lblDilBaslik As New System.Windows.Forms.Label
     Private btnDilTR, btnDilEN, btnDilKapat As New System.Windows.Forms.Button
     Private lblOkumaBaslik, lblOkumaAltBaslik, lblSesAltBaslik As New System.Windows.Forms.Label
@@ -117,9 +117,9 @@ Public Class Form3
         SetMenuButton(btnDil, mx + (btnW + gap) * 2, y1, btnW, btnH)
 
         SetMenuButton(btnOkuma, mx, y2, btnW, btnH)
-        SetMenuButton(btnBos, mx + btnW + gap, y2, btnW, btnH)
-        AddHandler btnBos.Click, AddressOf BtnSoketTol_Click
-        SetMenuButton(btnCicKal, mx + (btnW + gap) * 2, y2, btnW, btnH)
+        SetMenuButton(btnSoketTol, mx + btnW + gap, y2, btnW, btnH)
+        AddHandler btnSoketTol.Click, AddressOf BtnSoketTol_Click
+        SetMenuButton(btnKilavuzlar, mx + (btnW + gap) * 2, y2, btnW, btnH)
 
         SetMenuButton(btnKendiMenum, mx, y3, (btnW * 3 + gap * 2), btnH)
         btnKendiMenum.Visible = False
@@ -149,12 +149,12 @@ Public Class Form3
         AddHandler btnKendiMenum.Click, AddressOf BtnKendiMenum_Click
         AddHandler btnProgramla.Click, AddressOf BtnProgramla_Click
         AddHandler btnYedekGeriYukle.Click, AddressOf BtnYedekGeriYukle_Click
-        AddHandler btnCicKal.Click, AddressOf BtnCicKal_Click
+        AddHandler btnKilavuzlar.Click, AddressOf BtnKilavuzlar_Click
 
         panelMain.Controls.AddRange(New Control() {lblBaslik, btnDil, btnOkuma, btnVoltKal, btnDiyotKal, _
-                                                     btnBos, btnGuncelle, pbGuncelle, _
+                                                     btnSoketTol, btnGuncelle, pbGuncelle, _
                                                      btnSesIndir, pbSesIndir, btnKendiMenum, btnProgramla, _
-                                                     btnYedekGeriYukle, btnCicKal})
+                                                     btnYedekGeriYukle, btnKilavuzlar})
     End Sub
 
     ' ================================================================
@@ -305,7 +305,7 @@ Public Class Form3
                                                       btnCicUp, btnCicDown, btnCicSave, btnCicReset, btnCicKapat})
     End Sub
 
-    Private Sub BtnCicKal_Click(sender As Object, e As EventArgs)
+    Private Sub BtnKilavuzlar_Click(sender As Object, e As EventArgs)
         PlayClick()
         Dim f As New FormKilavuzlar
         f.StartPosition = FormStartPosition.Manual
@@ -663,7 +663,7 @@ Public Class Form3
         lblBaslik.Text = IIf(lang, "AYARLAR", "SETTINGS")
         btnDiyotKal.Text = IIf(lang, "DIYOT" & vbCrLf & "KALIBRASYON", "DIODE" & vbCrLf & "CALIBRATION")
         btnVoltKal.Text = IIf(lang, "VOLT" & vbCrLf & "KALIBRASYON", "VOLT" & vbCrLf & "CALIBRATION")
-        btnCicKal.Text = IIf(lang, "KULLANIM" & vbCrLf & "KILAVUZLARI", "USER" & vbCrLf & "MANUALS")
+        btnKilavuzlar.Text = IIf(lang, "KULLANIM" & vbCrLf & "KILAVUZLARI", "USER" & vbCrLf & "MANUALS")
         btnDil.Text = IIf(lang, "DİL" & vbCrLf & "SEÇİMİ", "LANGUAGE" & vbCrLf & "SETTING")
         btnOkuma.Text = IIf(lang, "SES" & vbCrLf & "AYARLARI", "SOUND" & vbCrLf & "SETTINGS")
         btnGuncelle.Text = IIf(lang, "GÜNCELLE", "UPDATE")
@@ -672,7 +672,7 @@ Public Class Form3
             "RESTORE BACKUP" & vbCrLf & "(download from server)")
         UpdateKendiMenumText()
         UpdateProgramlaText()
-        btnBos.Text = IIf(lang, "KARŞILAŞTIRMA" & vbCrLf & "TOLERANS AYARI", "COMPARISON" & vbCrLf & "TOLERANCE")
+        btnSoketTol.Text = IIf(lang, "KARŞILAŞTIRMA" & vbCrLf & "TOLERANS AYARI", "COMPARISON" & vbCrLf & "TOLERANCE")
         lblDilBaslik.Text = IIf(lang, "DİL SEÇİMİ", "LANGUAGE")
         btnDilTR.Text = IIf(lang, "TÜRKÇE", "TURKISH")
         btnDilEN.Text = "ENGLISH"

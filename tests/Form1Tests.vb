@@ -141,7 +141,7 @@ Public Class Form1Tests
                    Assert.Equal("00 24 58 FC", SonYazilan())
                    Tikla(ayar, "btnDiyotKal", "btnDiyotUp", "btnDiyotSave")
                    Assert.Equal("00 24 57 06", SonYazilan())
-                   Tikla(ayar, "btnBos")
+                   Tikla(ayar, "btnSoketTol")
                    For i = 1 To 25 : Tikla(ayar, "btnSoketTolUp") : Next
                    Assert.Equal(25, f.gSoketTolerans)
                    For i = 1 To 25 : Tikla(ayar, "btnSoketTolDown") : Next
