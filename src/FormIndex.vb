@@ -245,11 +245,11 @@ Public Class FormIndex
     End Sub
 
     Private Function KartTPVarMi(kartAdi As String) As Boolean
-        Dim kartYolu = IO.Path.Combine(kartlarKlasoru, kartAdi, "pinler.txt")
-        If Not IO.File.Exists(kartYolu) Then Return False
+        Dim dosyaPinleri = IO.Path.Combine(kartlarKlasoru, kartAdi, "pinler.txt")
+        If Not IO.File.Exists(dosyaPinleri) Then Return False
         ' Any non-blank line in pinler.txt counts as having test points.
-        For Each dosyaSatri In IO.File.ReadAllLines(kartYolu)
-            If dosyaSatri.Trim() <> "" Then Return True
+        For Each dosyaSatiri In IO.File.ReadAllLines(dosyaPinleri)
+            If dosyaSatiri.Trim() <> "" Then Return True
         Next
         Return False
     End Function
@@ -357,9 +357,9 @@ Public Class FormIndex
 
         ' Only the part before the coordinates is read, split on '~'. A line counts only when its
         ' third part is "1", and it is marked when its second part is non-blank.
-        For Each dosyaSatri In IO.File.ReadAllLines(dosyaPinleri)
-            If dosyaSatri.Trim() = "" Then Continue For
-            Dim alanlar = PinSatiriBol(dosyaSatri)
+        For Each dosyaSatiri In IO.File.ReadAllLines(dosyaPinleri)
+            If dosyaSatiri.Trim() = "" Then Continue For
+            Dim alanlar = PinSatiriBol(dosyaSatiri)
             If alanlar.Length < 1 Then Continue For
             Dim kod = alanlar(0).Split("~"c)
 
