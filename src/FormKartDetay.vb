@@ -93,19 +93,19 @@ Partial Public Class FormKartDetay
         toolbar.BackColor = Tema.AmberSayfaZemin
         IcerikAlani.Controls.Add(toolbar)
 
-        Dim btnTumSil As New Button
-        btnTumSil.Text = "SECILI SIL"
-        btnTumSil.Location = New Point(16, 10) : btnTumSil.Size = New Size(100, 34)
-        Tema.UygulaFlatButon(btnTumSil, Tema.Tehlike, Color.White)
-        AddHandler btnTumSil.Click, AddressOf btnSecilenPiniSil_Click
-        toolbar.Controls.Add(btnTumSil)
-
         Dim btnSecilenSil As New Button
-        btnSecilenSil.Text = "TUMUNU SIL"
-        btnSecilenSil.Location = New Point(122, 10) : btnSecilenSil.Size = New Size(110, 34)
+        btnSecilenSil.Text = "SECILI SIL"
+        btnSecilenSil.Location = New Point(16, 10) : btnSecilenSil.Size = New Size(100, 34)
         Tema.UygulaFlatButon(btnSecilenSil, Tema.Tehlike, Color.White)
-        AddHandler btnSecilenSil.Click, AddressOf btnTumPinleriSil_Click
+        AddHandler btnSecilenSil.Click, AddressOf btnSecilenPiniSil_Click
         toolbar.Controls.Add(btnSecilenSil)
+
+        Dim btnTumSil As New Button
+        btnTumSil.Text = "TUMUNU SIL"
+        btnTumSil.Location = New Point(122, 10) : btnTumSil.Size = New Size(110, 34)
+        Tema.UygulaFlatButon(btnTumSil, Tema.Tehlike, Color.White)
+        AddHandler btnTumSil.Click, AddressOf btnTumPinleriSil_Click
+        toolbar.Controls.Add(btnTumSil)
 
         btnTP = New Button
         btnTP.Text = "TP ISARETLE"
@@ -145,7 +145,7 @@ Partial Public Class FormKartDetay
 
         ' All toolbar buttons are hidden. Their actions are reached through the right-click menu
         ' built in SagTikMenu_Opening.
-        btnTumSil.Visible = False : btnSecilenSil.Visible = False : btnTP.Visible = False
+        btnSecilenSil.Visible = False : btnTumSil.Visible = False : btnTP.Visible = False
         btnKaydet.Visible = False : btnProgramlama.Visible = False : btnOlc.Visible = False
         lblBilgi.Text = "Sag tik = menu | Tikla = sec/TP ekle | Tekerlek = zoom"
         lblBilgi.Location = New Point(16, 10) : lblBilgi.Size = New Size(1064, 34)
@@ -322,13 +322,13 @@ Partial Public Class FormKartDetay
             Dim hedefPicY As Integer = scrollPanel.ClientSize.Height \ 2 - CInt(pinOrtaY * zoomFactor)
             pic.Location = SinirliKonum(hedefPicX, hedefPicY)
         Else
-            Dim oncekiOffsetX As Integer = CInt(orijinalKonum.X * zoomFactor)
-            Dim oncekiOffsetY As Integer = CInt(orijinalKonum.Y * zoomFactor)
+            Dim yeniOffsetX As Integer = CInt(orijinalKonum.X * zoomFactor)
+            Dim yeniOffsetY As Integer = CInt(orijinalKonum.Y * zoomFactor)
             ' Keeps the image point under the cursor fixed: the cursor's panel position minus that
             ' point's new offset. E.g. pic at -100, cursor at 300 inside pic, zoom 1 to 1.15:
             ' image point 300, new offset 345, new pic X = 200 - 345 = -145.
-            Dim yeniPicX As Integer = mouseEkranX - oncekiOffsetX
-            Dim yeniPicY As Integer = mouseEkranY - oncekiOffsetY
+            Dim yeniPicX As Integer = mouseEkranX - yeniOffsetX
+            Dim yeniPicY As Integer = mouseEkranY - yeniOffsetY
             pic.Location = SinirliKonum(yeniPicX, yeniPicY)
         End If
 
@@ -363,9 +363,8 @@ Partial Public Class FormKartDetay
         Dim deltaX As Integer = currentMouse.X - mausOrtaBaslangicMouse.X
         Dim deltaY As Integer = currentMouse.Y - mausOrtaBaslangicMouse.Y
 
-        Dim yeniKonum As Point = SinirliKonum(mausOrtaBaslangicPicX + deltaX, _
-                                               mausOrtaBaslangicPicY + deltaY)
-        pic.Location = yeniKonum
+        pic.Location = SinirliKonum(mausOrtaBaslangicPicX + deltaX, _
+                                   mausOrtaBaslangicPicY + deltaY)
     End Sub
 
     Private Sub pic_MouseUpOrta(sender As Object, e As MouseEventArgs)
@@ -396,8 +395,8 @@ Partial Public Class FormKartDetay
         menu.Items.Clear()
 
         If programlamaModuAktif Then
-            Dim miOlcBitir As ToolStripItem = menu.Items.Add("Programlamayi Bitir")
-            AddHandler miOlcBitir.Click, AddressOf btnProgramlama_Click
+            Dim miProgramlamaBitir As ToolStripItem = menu.Items.Add("Programlamayi Bitir")
+            AddHandler miProgramlamaBitir.Click, AddressOf btnProgramlama_Click
             Return
         End If
 
@@ -510,8 +509,8 @@ Partial Public Class FormKartDetay
                 Using brush As New SolidBrush(Color.FromArgb(90, renk))
                     e.Graphics.FillEllipse(brush, ekrandakiRect)
                 End Using
-                Dim kalem As Single = If(pin Is secilenPin, 4.0F, 2.5F)
-                Using rPen As New Pen(renk, kalem)
+                Dim kalemKalinligi As Single = If(pin Is secilenPin, 4.0F, 2.5F)
+                Using rPen As New Pen(renk, kalemKalinligi)
                     e.Graphics.DrawEllipse(rPen, ekrandakiRect)
                 End Using
 

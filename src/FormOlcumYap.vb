@@ -243,8 +243,7 @@ Partial Public Class FormOlcumYap
         If orijinalResim Is Nothing Then Return 1.0F
         ' Uses the panel's outer size. Example: a 2000×1500 image in a 1000×800 panel gives
         ' min(0.5, 0.533) = 0.5.
-        Dim zoomF = Math.Min(CSng(scrollPanel.Width) / CSng(orijinalResim.Width), CSng(scrollPanel.Height) / CSng(orijinalResim.Height))
-        Return zoomF
+        Return Math.Min(CSng(scrollPanel.Width) / CSng(orijinalResim.Width), CSng(scrollPanel.Height) / CSng(orijinalResim.Height))
     End Function
 
     Private Function TPNumarasi(ad As String) As Integer
@@ -366,10 +365,10 @@ Partial Public Class FormOlcumYap
             ' Arti (crosshair) isareti ile hedef noktayi belirt.
             Dim cx As Integer = r.X + r.Width \ 2
             Dim cy As Integer = r.Y + r.Height \ 2
-            Dim artmBoyu As Integer = Math.Max(4, r.Width \ 4)
+            Dim artiBoyu As Integer = Math.Max(4, r.Width \ 4)
             Using penCrosshair = New Pen(Color.White, 2)
-                e.Graphics.DrawLine(penCrosshair, cx - artmBoyu, cy, cx + artmBoyu, cy)
-                e.Graphics.DrawLine(penCrosshair, cx, cy - artmBoyu, cx, cy + artmBoyu)
+                e.Graphics.DrawLine(penCrosshair, cx - artiBoyu, cy, cx + artiBoyu, cy)
+                e.Graphics.DrawLine(penCrosshair, cx, cy - artiBoyu, cx, cy + artiBoyu)
             End Using
 
             Dim yazi = t.Ad
@@ -440,11 +439,11 @@ Partial Public Class FormOlcumYap
         Dim gorunurAlanAlt As Integer = gorunurAlanUst + scrollPanel.ClientSize.Height
 
         ' Okun kapladigi dikey alan; etiket bu alanla kesismesin.
-        Dim okGenisligi As Integer = 62
+        Dim okDikeyPayi As Integer = 62
         ' Both values are vertical positions, 62 px above and below the TP centre. The left-side
         ' placements put the label outside this band, where the rightward arrow is drawn.
-        Dim okSolX As Integer = r.Y + r.Height \ 2 - okGenisligi
-        Dim okSagX As Integer = r.Y + r.Height \ 2 + okGenisligi
+        Dim okUstY As Integer = r.Y + r.Height \ 2 - okDikeyPayi
+        Dim okAltY As Integer = r.Y + r.Height \ 2 + okDikeyPayi
 
         ' Etiketi gorunur alan icinde, TP'nin yakinina yerlestir.
         Dim solX As Integer
@@ -460,12 +459,12 @@ Partial Public Class FormOlcumYap
         ElseIf r.Bottom + 6 + lh <= gorunurAlanAlt Then
             solX = Math.Max(gorunurAlanSol, Math.Min(gorunurAlanSag - lw, r.X + r.Width \ 2 - lw \ 2))
             topY = r.Bottom + 6
-        ElseIf okSolX - lh - 4 >= gorunurAlanUst Then
+        ElseIf okUstY - lh - 4 >= gorunurAlanUst Then
             solX = Math.Max(gorunurAlanSol, r.X - lw - 6)
-            topY = okSolX - lh - 4
-        ElseIf okSagX + 4 + lh <= gorunurAlanAlt Then
+            topY = okUstY - lh - 4
+        ElseIf okAltY + 4 + lh <= gorunurAlanAlt Then
             solX = Math.Max(gorunurAlanSol, r.X - lw - 6)
-            topY = okSagX + 4
+            topY = okAltY + 4
         Else
             solX = Math.Max(gorunurAlanSol, gorunurAlanSag - lw - 4)
             topY = Math.Max(gorunurAlanUst, Math.Min(gorunurAlanAlt - lh, r.Y - 4))
@@ -654,7 +653,7 @@ Partial Public Class FormOlcumYap
 
         Dim tp = tpler(index)
         Dim okunanDeger As String = anaForm.Label8.Text
-        Dim esitlikMi As Boolean = KarsilastirDegerleri(tp.Deger, okunanDeger)
+        Dim uygunMu As Boolean = KarsilastirDegerleri(tp.Deger, okunanDeger)
 
         ' Bu TP'yi olculmus sete ekliyoruz - test ilerlemesi icin.
         olculenIndeksler.Add(index)
@@ -662,10 +661,10 @@ Partial Public Class FormOlcumYap
         hataliTPler.RemoveAll(Function(h) h(0) = tp.Ad)
         ' Each entry is laid out as {name, reference, reading}. RemoveAll keys on h(0), and
         ' GosterRapor reads the three fields in that order.
-        If Not esitlikMi Then hataliTPler.Add({tp.Ad, tp.Deger, okunanDeger})
+        If Not uygunMu Then hataliTPler.Add({tp.Ad, tp.Deger, okunanDeger})
 
         ' Sonucu etikette renkli goster
-        If esitlikMi Then
+        If uygunMu Then
             lblCanliOlcum.BackColor = Color.FromArgb(20, 150, 20)
             lblCanliOlcum.ForeColor = Color.White
             lblCanliOlcum.Text = " " & tp.Ad & ": " & okunanDeger & " (ref " & tp.Deger & ") - DOGRU "
@@ -675,7 +674,7 @@ Partial Public Class FormOlcumYap
             lblCanliOlcum.Text = " " & tp.Ad & ": " & okunanDeger & " (ref " & tp.Deger & ") - YANLIS "
         End If
         ' Okunan diyot degeri (Label8.Text) ve sonuc seslendirilir.
-        SeslendirSonuc(okunanDeger, esitlikMi)
+        SeslendirSonuc(okunanDeger, uygunMu)
 
         ' Bir sonraki TP'ye gecmeden once sonucu gormek icin kisa bir bekleme.
         If gecisTimer IsNot Nothing Then gecisTimer.Stop() : gecisTimer.Dispose()
@@ -771,25 +770,25 @@ Partial Public Class FormOlcumYap
         rapor.ForeColor = Color.White
 
         ' Form yuksekligi hatali satir sayisina gore belirlenir.
-        Dim padLbl As Integer = 40
-        Dim menzLine As Integer = 23
-        Dim bos As Integer = 28
+        Dim etiketYuksekligi As Integer = 40
+        Dim satirYuksekligi As Integer = 23
+        Dim baslikPayi As Integer = 28
         ' Example: 3 failures give 3×23+28 = 97, so the height is 40+97+30 = 167. No failures give
         ' 93, which is raised to 120. From 27 failures on, the height is capped at 700 and the
         ' grid scrolls.
-        Dim ynt As Integer = If(hataliTPler.Count = 0, menzLine, hataliTPler.Count * menzLine + bos)
-        Dim ast As Integer = padLbl + ynt + 30
-        ast = Math.Max(ast, 120)
-        ast = Math.Min(ast, 700)
+        Dim gridYuksekligi As Integer = If(hataliTPler.Count = 0, satirYuksekligi, hataliTPler.Count * satirYuksekligi + baslikPayi)
+        Dim formYuksekligi As Integer = etiketYuksekligi + gridYuksekligi + 30
+        formYuksekligi = Math.Max(formYuksekligi, 120)
+        formYuksekligi = Math.Min(formYuksekligi, 700)
 
         rapor.FormBorderStyle = FormBorderStyle.FixedSingle
-        rapor.Size = New Size(420, ast)
+        rapor.Size = New Size(420, formYuksekligi)
         rapor.StartPosition = FormStartPosition.CenterScreen
         rapor.TopMost = True
 
         Dim lblSonuc As New Label()
         lblSonuc.Dock = DockStyle.Top
-        lblSonuc.Height = padLbl
+        lblSonuc.Height = etiketYuksekligi
         lblSonuc.TextAlign = ContentAlignment.MiddleCenter
         lblSonuc.Font = New Font("Microsoft Sans Serif", 11, FontStyle.Bold)
         lblSonuc.ForeColor = Color.White
