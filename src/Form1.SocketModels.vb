@@ -229,10 +229,8 @@ Partial Public Class Form1
             Dim dosyaYolu = Application.StartupPath & "\KENDI_MENUM\MODELLER\" & model & "\SOKET\" & soketAdi & "\" & soketAdi & ".txt"
             If Not File.Exists(dosyaYolu) Then Return False
 
-            Dim lines = File.ReadAllLines(dosyaYolu)
-
             ' === Yeni format tespiti ===
-            Return IsaretVarMi(lines)
+            Return IsaretVarMi(File.ReadAllLines(dosyaYolu))
 
         Catch
             Return False

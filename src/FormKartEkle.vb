@@ -10,7 +10,7 @@ Public Class FormKartEkle
     Private ReadOnly kartlarKlasoru As String
     Private ReadOnly gAnaForm As Form1
 
-    Private ReadOnly ArkaAcikRengi As Color = Tema.AmberSayfaZemin
+    Private ReadOnly ArkaRengi As Color = Tema.AmberSayfaZemin
     Private ReadOnly GirdiArkaRengi As Color = Tema.AmberPasifZemin
     Private ReadOnly GirdiKenarRengi As Color = Tema.AmberEkranCerceve
     Private ReadOnly YaziKoyu As Color = Tema.AmberPasifYazi
@@ -29,7 +29,7 @@ Public Class FormKartEkle
         ' The content is laid out in 432 px, and BaslikYuksekligi is added on top. KAYDET ends at
         ' 384 + 35 = 419, which leaves a 13 px bottom margin.
         Me.ClientSize = New Size(384, 432 + BaslikYuksekligi)
-        IcerikAlani.BackColor = ArkaAcikRengi
+        IcerikAlani.BackColor = ArkaRengi
         BaslikRenkleriniAyarla(Tema.AmberPasifZemin, Color.Black)
         Me.StartPosition = FormStartPosition.CenterScreen
 
@@ -44,16 +44,16 @@ Public Class FormKartEkle
 
         ' The panel's 1 px padding, with the borderless TextBox at (1,1) sized 344 x 20, leaves a
         ' 1 px orange frame visible around the box.
-        Dim ikIsim As New Panel()
-        ikIsim.Location = New Point(19, 32)
-        ikIsim.Size = New Size(346, 22)
-        ikIsim.BackColor = Color.FromArgb(230, 140, 60)
-        ikIsim.Padding = New Padding(1)
-        IcerikAlani.Controls.Add(ikIsim)
+        Dim cerceveIsim As New Panel()
+        cerceveIsim.Location = New Point(19, 32)
+        cerceveIsim.Size = New Size(346, 22)
+        cerceveIsim.BackColor = Color.FromArgb(230, 140, 60)
+        cerceveIsim.Padding = New Padding(1)
+        IcerikAlani.Controls.Add(cerceveIsim)
 
         txtIsim = New TextBox()
         txtIsim.Location = New Point(1, 1)
-        txtIsim.Size = New Size(ikIsim.Width - 2, ikIsim.Height - 2)
+        txtIsim.Size = New Size(cerceveIsim.Width - 2, cerceveIsim.Height - 2)
         txtIsim.Font = Tema.YaziNormal
         txtIsim.BackColor = GirdiArkaRengi
         txtIsim.ForeColor = YaziKoyu
@@ -61,7 +61,7 @@ Public Class FormKartEkle
         ' Multiline lets the box keep the 20 px height set above instead of the single-line
         ' font-driven height.
         txtIsim.Multiline = True
-        ikIsim.Controls.Add(txtIsim)
+        cerceveIsim.Controls.Add(txtIsim)
 
         ' ── Model etiketi + kutusu (Y=66 baslik, Y=82 kutu) ──
         Dim lblModel As New Label()
@@ -72,22 +72,22 @@ Public Class FormKartEkle
         lblModel.Size = New Size(160, 14)
         IcerikAlani.Controls.Add(lblModel)
 
-        Dim ikModel As New Panel()
-        ikModel.Location = New Point(19, 82)
-        ikModel.Size = New Size(346, 22)
-        ikModel.BackColor = Color.FromArgb(230, 140, 60)
-        ikModel.Padding = New Padding(1)
-        IcerikAlani.Controls.Add(ikModel)
+        Dim cerceveModel As New Panel()
+        cerceveModel.Location = New Point(19, 82)
+        cerceveModel.Size = New Size(346, 22)
+        cerceveModel.BackColor = Color.FromArgb(230, 140, 60)
+        cerceveModel.Padding = New Padding(1)
+        IcerikAlani.Controls.Add(cerceveModel)
 
         txtModel = New TextBox()
         txtModel.Location = New Point(1, 1)
-        txtModel.Size = New Size(ikModel.Width - 2, ikModel.Height - 2)
+        txtModel.Size = New Size(cerceveModel.Width - 2, cerceveModel.Height - 2)
         txtModel.Font = Tema.YaziNormal
         txtModel.BackColor = GirdiArkaRengi
         txtModel.ForeColor = YaziKoyu
         txtModel.BorderStyle = BorderStyle.None
         txtModel.Multiline = True
-        ikModel.Controls.Add(txtModel)
+        cerceveModel.Controls.Add(txtModel)
 
         ' ── Fotograf etiketi + onizleme (Y=115 baslik, Y=131 foto) ──
         Dim lblFoto As New Label()

@@ -135,12 +135,12 @@ Module Tema
                 yaziAlani = New RectangleF(10 + ikonBoyut + 8, 0, btn.Width - (10 + ikonBoyut + 8) - 8, btn.Height)
             End If
 
-            Using yaziFr As New SolidBrush(btn.ForeColor)
+            Using yaziFirca As New SolidBrush(btn.ForeColor)
                 Using sf As New StringFormat()
                     sf.Alignment = StringAlignment.Center
                     sf.LineAlignment = StringAlignment.Center
                     sf.Trimming = StringTrimming.EllipsisCharacter
-                    e.Graphics.DrawString(btn.Text, btn.Font, yaziFr, yaziAlani, sf)
+                    e.Graphics.DrawString(btn.Text, btn.Font, yaziFirca, yaziAlani, sf)
                 End Using
             End Using
         End Using
@@ -238,8 +238,8 @@ Module Tema
                 g.DrawLine(kalem, 17 * s, 12 * s, 21 * s, 12 * s)
                 g.DrawLine(kalem, 17 * s, 16 * s, 21 * s, 16 * s)
             End Using
-            Using deliq As New SolidBrush(renk)
-                g.FillEllipse(deliq, 10 * s, 5.5F * s, 4 * s, 4 * s)
+            Using delik As New SolidBrush(renk)
+                g.FillEllipse(delik, 10 * s, 5.5F * s, 4 * s, 4 * s)
             End Using
         End Using
         Return bmp
@@ -253,7 +253,7 @@ Module Tema
             Dim merkez As New PointF(12 * s, 12 * s)
             Dim disYaricap As Single = 9 * s
             Dim dolguYaricap As Single = 6.5F * s
-            Dim dişYaricap As Single = 3.2F * s
+            Dim disCapi As Single = 3.2F * s
             Using br As New SolidBrush(renk)
                 ' Eight teeth sit at 45 degree steps, 9 units from the centre.
                 For i As Integer = 0 To 7
@@ -262,7 +262,7 @@ Module Tema
                     Dim y As Single = CSng(Math.Sin(aci)) * disYaricap
                     ' The tooth size is used as the ellipse width. Half of it is subtracted so
                     ' each tooth is centred on its point.
-                    g.FillEllipse(br, merkez.X + x - dişYaricap / 2, merkez.Y + y - dişYaricap / 2, dişYaricap, dişYaricap)
+                    g.FillEllipse(br, merkez.X + x - disCapi / 2, merkez.Y + y - disCapi / 2, disCapi, disCapi)
                 Next
                 g.FillEllipse(br, merkez.X - dolguYaricap, merkez.Y - dolguYaricap, dolguYaricap * 2, dolguYaricap * 2)
             End Using
@@ -321,8 +321,7 @@ Module Tema
         ' The stream is not disposed because GDI+ needs it open for as long as the image lives.
         ' The file is read into memory first, so it is not left locked.
         Dim ms As New IO.MemoryStream(bytes)
-        Dim img As Image = Image.FromStream(ms)
-        Return img
+        Return Image.FromStream(ms)
     End Function
 
 End Module
