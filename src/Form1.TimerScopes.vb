@@ -12,7 +12,7 @@ Partial Public Class Form1
             ''' One-shot tick. The timer is stopped and disposed before the report is shown, so
             ''' GosterRapor runs once per timer.
             ''' </summary>
-            Public Sub OnReportTimerTick(ts As Object, te As EventArgs)
+            Public Sub OnReportTimerTick(sender As Object, e As EventArgs)
                 ReportTimer.Stop()
                 ReportTimer.Dispose()
                 Scope.MainForm.GosterRapor()
@@ -36,13 +36,13 @@ Partial Public Class Form1
             Me.Owner = owner
         End Sub
 
-        Public Sub FirstTimer_Tick(ts As Object, te As EventArgs)
+        Public Sub FirstTimer_Tick(sender As Object, e As EventArgs)
             FirstTimer.Stop()
             FirstTimer.Dispose()
             If Owner.gSound Then Owner.SafePlay(Application.StartupPath & "\mp3\" & PointSound & ".wav")
         End Sub
 
-        Public Sub SecondTimer_Tick(ts As Object, te As EventArgs)
+        Public Sub SecondTimer_Tick(sender As Object, e As EventArgs)
             ' Each zero before the decimal number plays on a tick of its own, 450 ms apart.
             If LeadingZeros > 0 Then
                 LeadingZeros -= 1
@@ -67,7 +67,7 @@ Partial Public Class Form1
         ''' <summary>
         ''' These are Windows Forms timers, so the tick and ImgLoad run on the UI thread.
         ''' </summary>
-        Public Sub OnImgLoadTimerTick(ts As Object, te As EventArgs)
+        Public Sub OnImgLoadTimerTick(sender As Object, e As EventArgs)
             ImgLoadTimer.Stop()
             ImgLoadTimer.Dispose()
             MainForm.ImgLoad()
@@ -82,7 +82,7 @@ Partial Public Class Form1
         Public SoundTimer As Timer
         Public MainForm As Form1
 
-        Public Sub OnSoundTimerTick(tsA As Object, teA As EventArgs)
+        Public Sub OnSoundTimerTick(sender As Object, e As EventArgs)
             ' The state object holds a back reference to this scope, so its tick can still reach
             ' MainForm after this handler returns.
             Dim state As New SoundReportState()
@@ -108,7 +108,7 @@ Partial Public Class Form1
             Public ReportTimer As Timer
             Public Scope As MeasuredWrongFinish
 
-            Public Sub OnReportTimerTick(ts As Object, te As EventArgs)
+            Public Sub OnReportTimerTick(sender As Object, e As EventArgs)
                 ReportTimer.Stop()
                 ReportTimer.Dispose()
                 Scope.MainForm.GosterRapor()
@@ -120,7 +120,7 @@ Partial Public Class Form1
         Public ImgLoadTimer As Timer
         Public MainForm As Form1
 
-        Public Sub OnImgLoadTimerTick(ts As Object, te As EventArgs)
+        Public Sub OnImgLoadTimerTick(sender As Object, e As EventArgs)
             ImgLoadTimer.Stop()
             ImgLoadTimer.Dispose()
             MainForm.ImgLoad()
@@ -131,7 +131,7 @@ Partial Public Class Form1
         Public SoundTimer As Timer
         Public MainForm As Form1
 
-        Public Sub OnSoundTimerTick(tsA As Object, teA As EventArgs)
+        Public Sub OnSoundTimerTick(sender As Object, e As EventArgs)
             Dim state As New SoundReportDelayState()
             state.Scope = Me
             SoundTimer.Stop()
@@ -149,7 +149,7 @@ Partial Public Class Form1
             Public ReportTimer As Timer
             Public Scope As ContinuityCorrectFinish
 
-            Public Sub OnReportTimerTick(ts As Object, te As EventArgs)
+            Public Sub OnReportTimerTick(sender As Object, e As EventArgs)
                 ReportTimer.Stop()
                 ReportTimer.Dispose()
                 Scope.MainForm.GosterRapor()
@@ -161,7 +161,7 @@ Partial Public Class Form1
         Public ImgLoadTimer As Timer
         Public MainForm As Form1
 
-        Public Sub OnImgLoadTimerTick(ts As Object, te As EventArgs)
+        Public Sub OnImgLoadTimerTick(sender As Object, e As EventArgs)
             ImgLoadTimer.Stop()
             ImgLoadTimer.Dispose()
             MainForm.ImgLoad()
@@ -172,7 +172,7 @@ Partial Public Class Form1
         Public SoundTimer As Timer
         Public MainForm As Form1
 
-        Public Sub OnSoundTimerTick(tsA As Object, teA As EventArgs)
+        Public Sub OnSoundTimerTick(sender As Object, e As EventArgs)
             Dim state As New SoundReportWaitState()
             state.Scope = Me
             SoundTimer.Stop()
@@ -190,7 +190,7 @@ Partial Public Class Form1
             Public ReportTimer As Timer
             Public Scope As ContinuityWrongFinish
 
-            Public Sub OnReportTimerTick(ts As Object, te As EventArgs)
+            Public Sub OnReportTimerTick(sender As Object, e As EventArgs)
                 ReportTimer.Stop()
                 ReportTimer.Dispose()
                 Scope.MainForm.GosterRapor()
@@ -202,7 +202,7 @@ Partial Public Class Form1
         Public ImgLoadTimer As Timer
         Public MainForm As Form1
 
-        Public Sub OnImgLoadTimerTick(ts As Object, te As EventArgs)
+        Public Sub OnImgLoadTimerTick(sender As Object, e As EventArgs)
             ImgLoadTimer.Stop()
             ImgLoadTimer.Dispose()
             MainForm.ImgLoad()
@@ -213,7 +213,7 @@ Partial Public Class Form1
         Public SoundTimer As Timer
         Public MainForm As Form1
 
-        Public Sub OnSoundTimerTick(tsA As Object, teA As EventArgs)
+        Public Sub OnSoundTimerTick(sender As Object, e As EventArgs)
             Dim state As New SoundReportPauseState()
             state.Scope = Me
             SoundTimer.Stop()
@@ -231,7 +231,7 @@ Partial Public Class Form1
             Public ReportTimer As Timer
             Public Scope As DefaultWrongFinish
 
-            Public Sub OnReportTimerTick(ts As Object, te As EventArgs)
+            Public Sub OnReportTimerTick(sender As Object, e As EventArgs)
                 ReportTimer.Stop()
                 ReportTimer.Dispose()
                 Scope.MainForm.GosterRapor()
@@ -243,7 +243,7 @@ Partial Public Class Form1
         Public ImgLoadTimer As Timer
         Public MainForm As Form1
 
-        Public Sub OnImgLoadTimerTick(ts As Object, te As EventArgs)
+        Public Sub OnImgLoadTimerTick(sender As Object, e As EventArgs)
             ImgLoadTimer.Stop()
             ImgLoadTimer.Dispose()
             MainForm.ImgLoad()
@@ -254,7 +254,7 @@ Partial Public Class Form1
         Public SoundTimer As Timer
         Public MainForm As Form1
 
-        Public Sub OnSoundTimerTick(tsA As Object, teA As EventArgs)
+        Public Sub OnSoundTimerTick(sender As Object, e As EventArgs)
             Dim state As New SoundReportLaterState()
             state.Scope = Me
             SoundTimer.Stop()
@@ -272,7 +272,7 @@ Partial Public Class Form1
             Public ReportTimer As Timer
             Public Scope As SoundReportLaterScope
 
-            Public Sub OnReportTimerTick(ts As Object, te As EventArgs)
+            Public Sub OnReportTimerTick(sender As Object, e As EventArgs)
                 ReportTimer.Stop()
                 ReportTimer.Dispose()
                 Scope.MainForm.GosterRapor()
@@ -284,7 +284,7 @@ Partial Public Class Form1
         Public ImgLoadTimer As Timer
         Public MainForm As Form1
 
-        Public Sub OnImgLoadTimerTick(ts As Object, te As EventArgs)
+        Public Sub OnImgLoadTimerTick(sender As Object, e As EventArgs)
             ImgLoadTimer.Stop()
             ImgLoadTimer.Dispose()
             MainForm.ImgLoad()
@@ -295,7 +295,7 @@ Partial Public Class Form1
         Public SoundTimer As Timer
         Public MainForm As Form1
 
-        Public Sub OnSoundTimerTick(tsA As Object, teA As EventArgs)
+        Public Sub OnSoundTimerTick(sender As Object, e As EventArgs)
             Dim state As New SoundReportHoldState()
             state.Scope = Me
             SoundTimer.Stop()
@@ -313,7 +313,7 @@ Partial Public Class Form1
             Public ReportTimer As Timer
             Public Scope As SoundReportHoldScope
 
-            Public Sub OnReportTimerTick(ts As Object, te As EventArgs)
+            Public Sub OnReportTimerTick(sender As Object, e As EventArgs)
                 ReportTimer.Stop()
                 ReportTimer.Dispose()
                 Scope.MainForm.GosterRapor()
@@ -346,7 +346,7 @@ Partial Public Class Form1
         Public ViewerWidth As Integer
         Public MainForm As Form1
 
-        Public Sub SyncViewerImage(ts As Object, te As EventArgs)
+        Public Sub SyncViewerImage(sender As Object, e As EventArgs)
             ' The check compares references, so the image is reassigned only when the main form
             ' shows a different one, not on every tick.
             If MainForm.imgViewerPb IsNot Nothing AndAlso MainForm.imgViewerPb.Image IsNot Nothing AndAlso ViewerPicture.Image IsNot MainForm.imgViewerPb.Image Then
@@ -457,7 +457,7 @@ Partial Public Class Form1
             ''' After the 300 ms delay, this copies the image, the measure button's look and the
             ''' Prev enabled state from the main form.
             ''' </summary>
-            Public Sub OnPrevTimerTick(ts As Object, te As EventArgs)
+            Public Sub OnPrevTimerTick(sender As Object, e As EventArgs)
                 PrevTimer.Stop()
                 PrevTimer.Dispose()
                 ' If the main form's picture box or image is missing, the current viewer image
@@ -478,7 +478,7 @@ Partial Public Class Form1
             ''' <summary>
             ''' Same steps as PrevTimerState, and the Next button's enabled state is refreshed too.
             ''' </summary>
-            Public Sub OnNextTimerTick(ts As Object, te As EventArgs)
+            Public Sub OnNextTimerTick(sender As Object, e As EventArgs)
                 NextTimer.Stop()
                 NextTimer.Dispose()
                 If Scope.MainForm.imgViewerPb IsNot Nothing AndAlso Scope.MainForm.imgViewerPb.Image IsNot Nothing Then
