@@ -123,9 +123,7 @@ Public Class FormIndex
                 flow.Controls.Add(KartTileOlustur(ad))
             Else
                 bosSayac += 1
-                Dim slotIdx As Integer = i
-                Dim numarasi As Integer = bosSayac
-                flow.Controls.Add(BosYuvaOlustur(numarasi, slotIdx))
+                flow.Controls.Add(BosYuvaOlustur(bosSayac, i))
             End If
         Next
     End Sub
